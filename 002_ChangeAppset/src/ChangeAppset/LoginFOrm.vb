@@ -1,0 +1,52 @@
+Namespace ChangeAppset
+Public Class LoginFOrm
+    Private ContinueIsAllowed As Boolean = False
+    Private Sub ClickMe() Handles LoginButton.Click
+        ' Only an empty box or a single space counts as no password; any other blank text gets the
+        ' incorrect-password message.
+        If PasswordTextBox.Text = "" Or PasswordTextBox.Text = " " Then
+            ContinueIsAllowed = False
+            MsgBox("Please Enter Your Password.")
+        ElseIf PasswordTextBox.Text = "<ADMIN_PASSWORD>" Then
+            SessionState.theLoginRoll = ChangeAppset1.LoginRoll.Admin
+            ContinueIsAllowed = True
+            MainWindow.AdminMenuItem.Checked = True
+            Me.Close()
+        ElseIf PasswordTextBox.Text = "<SEP_PASSWORD>" Then
+            SessionState.theLoginRoll = ChangeAppset1.LoginRoll.SEP
+            ContinueIsAllowed = True
+            MainWindow.AdminMenuItem.Checked = True
+            Me.Close()
+        ElseIf PasswordTextBox.Text = "<SETTINGS_PASSWORD>" Then
+            MainWindow.AdminMenuItem.Visible = False
+            MainWindow.ToolsMenuItem.Visible = False
+            MainWindow.SepMenuItem.Checked = True
+            MainWindow.ImageOpenFileDialog.Filter = "Setting Files|*.ASI"
+            MainWindow.Button7_Click()
+            ContinueIsAllowed = True
+            Me.Close()
+        Else
+            ContinueIsAllowed = False
+            MsgBox("Your Password is incorrect!")
+        End If
+    End Sub
+
+    Private Sub LoginFOrm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Closing without a valid login ends the whole program, so every success branch sets
+        ' ContinueIsAllowed before calling Me.Close().
+        If ContinueIsAllowed = False Then
+            End
+        Else
+        End If
+    End Sub
+
+    Private Sub LoginFOrm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.Enter Then ClickMe()
+    End Sub
+
+    Private Sub LoginFOrm_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+        ' Lets the form see Enter pressed in the password box, treating it as a Login click.
+        Me.KeyPreview = True
+    End Sub
+End Class
+End Namespace

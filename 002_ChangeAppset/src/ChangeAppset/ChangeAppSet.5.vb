@@ -19,7 +19,7 @@ Partial Public Class ChangeAppset
     ''' Stores FingerprintModeInput as FPMode, always in the Settings table with the current
     ''' password.
     ''' </summary>
-    Private Sub SaveFingerprintMode(sender As Object, e As EventArgs)
+    Private Sub SaveFingerprintMode(sender As Object, e As EventArgs) Handles FP.Click
         Try
             ' String.Replace is ordinal and case-sensitive, so the path must contain "Appett.ASI"
             ' exactly. For example, C:\Data\Appett.ASI becomes C:\Data\AppSett.mdb. Without that
@@ -82,7 +82,7 @@ Partial Public Class ChangeAppset
     ''' Stores RfidModeInput as RFIDMode, always in the Settings table with the current password.
     ''' The steps match SaveFingerprintMode.
     ''' </summary>
-    Private Sub SaveRfidMode(sender As Object, e As EventArgs)
+    Private Sub SaveRfidMode(sender As Object, e As EventArgs) Handles RFID.Click
         Try
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             Dim ConPeltetixString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password={DATABASE_PASSWORD}"
@@ -127,7 +127,7 @@ Partial Public Class ChangeAppset
     ''' <summary>
     ''' Stores LanModeInput as LANMode, always in the Settings table with the current password.
     ''' </summary>
-    Private Sub SaveLanMode(sender As Object, e As EventArgs)
+    Private Sub SaveLanMode(sender As Object, e As EventArgs) Handles LAN.Click
         Try
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             Dim ConPeltetixString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password={DATABASE_PASSWORD}"
@@ -171,7 +171,7 @@ Partial Public Class ChangeAppset
     ''' Stores FingerprintIsNewInput as FPIsNew. The radio picks the table, column names and
     ''' password, and both branches run the same unpack, write and pack sequence.
     ''' </summary>
-    Private Sub SaveFingerprintIsNew(sender As Object, e As EventArgs)
+    Private Sub SaveFingerprintIsNew(sender As Object, e As EventArgs) Handles FPIsNew.Click
         Try
             If ApplicationSettingsRadio.Checked = True Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
@@ -260,7 +260,7 @@ Partial Public Class ChangeAppset
     ''' Stores FingerprintIpTextBox.Text as FPIP in the table picked by the radio, but only after
     ''' the dot-count check passes.
     ''' </summary>
-    Private Sub SaveFingerprintIp(sender As Object, e As EventArgs)
+    Private Sub SaveFingerprintIp(sender As Object, e As EventArgs) Handles FPIP.Click
         Try
             If FingerprintIpTextBox.Text.Split("."c).Length = 4 Then
                 If ApplicationSettingsRadio.Checked = True Then
@@ -344,7 +344,7 @@ Partial Public Class ChangeAppset
     ''' <summary>
     ''' Stores SecurityLevelInput as SecurityLevel in the table picked by the radio.
     ''' </summary>
-    Private Sub SaveSecurityLevel(sender As Object, e As EventArgs)
+    Private Sub SaveSecurityLevel(sender As Object, e As EventArgs) Handles SecurityLevel.Click
         Try
             If ApplicationSettingsRadio.Checked = True Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))

@@ -85,6 +85,10 @@ Partial Public Class ChangeAppset
         Me.WorkBookModeUpDown = New System.Windows.Forms.NumericUpDown()
         Me.WorkBook = New System.Windows.Forms.Button()
         Me.RadioButton3 = New System.Windows.Forms.RadioButton()
+        Me.MainMenu1 = New System.Windows.Forms.MainMenu()
+        Me.AdminMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ToolsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.SepMenuItem = New System.Windows.Forms.MenuItem()
         CType(Me.FullScreenNumeric, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ModeNumeric, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.LastAutoDetectionVal, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -855,6 +859,25 @@ Partial Public Class ChangeAppset
         Me.RadioButton3.Text = "IceCream"
         Me.RadioButton3.UseVisualStyleBackColor = True
         '
+        'MainMenu1
+        '
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.AdminMenuItem, Me.ToolsMenuItem, Me.SepMenuItem})
+        '
+        'AdminMenuItem
+        '
+        Me.AdminMenuItem.Index = 0
+        Me.AdminMenuItem.Text = "Admin"
+        '
+        'ToolsMenuItem
+        '
+        Me.ToolsMenuItem.Index = 1
+        Me.ToolsMenuItem.Text = "Tools"
+        '
+        'SepMenuItem
+        '
+        Me.SepMenuItem.Index = 2
+        Me.SepMenuItem.Text = "Sep"
+        '
         'ChangeAppset
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -925,6 +948,7 @@ Partial Public Class ChangeAppset
         Me.Controls.Add(Me.AutoDetection)
         Me.Controls.Add(Me.FullScreen)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Menu = Me.MainMenu1
         Me.Name = "ChangeAppset"
         Me.Text = "ChangeAppset"
         CType(Me.FullScreenNumeric, System.ComponentModel.ISupportInitialize).EndInit()

@@ -17,52 +17,52 @@ Partial Public Class ChangeAppset
                 'Editing Fixed Properties For Telsarex Format
                 Dim dta As New DataTable
                 If ImageOpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ' Hides the fields that only the newer format fills and shows TextBox94, 38,
-                    ' 37, 28, 27 and 25, so the form shows only what this branch loads.
-                    TextBox33.Visible = False
+                    ' Hides the fields that only the newer format fills and shows the Pro and
+                    ' Mode rows, so the form shows only what this branch loads.
+                    NetDBname.Visible = False
                     NetDatabaseNameBox.Visible = False
-                    TextBox44.Visible = False
-                    TextBox50.Visible = False
+                    LastNetDBNameText.Visible = False
+                    NetServerName.Visible = False
                     NetServerNameBox.Visible = False
-                    TextBox81.Visible = False
-                    TextBox84.Visible = False
-                    TextBox86.Visible = False
-                    TextBox87.Visible = False
-                    TextBox88.Visible = False
-                    TextBox89.Visible = False
-                    TextBox90.Visible = False
-                    TextBox91.Visible = False
+                    LastNetServerNameText.Visible = False
+                    SMS.Visible = False
+                    SMSVal.Visible = False
+                    LastSMSVal.Visible = False
+                    Company.Visible = False
+                    CompanyVal.Visible = False
+                    LastCompanyVal.Visible = False
+                    Gym.Visible = False
                     GymModeUpDown.Visible = False
-                    TextBox93.Visible = False
-                    TextBox94.Visible = True
-                    TextBox38.Visible = True
-                    TextBox37.Visible = True
-                    TextBox28.Visible = True
-                    TextBox27.Visible = True
-                    TextBox25.Visible = True
-                    TextBox11.Visible = False
+                    LastGymVal.Visible = False
+                    Pro.Visible = True
+                    ProVal.Visible = True
+                    LastProVal.Visible = True
+                    Mode.Visible = True
+                    ModeText.Visible = True
+                    LastModeText.Visible = True
+                    RFID.Visible = False
                     RfidModeInput.Visible = False
-                    TextBox23.Visible = False
-                    TextBox52.Visible = False
+                    LastRFIDVal.Visible = False
+                    RFIDIsNew.Visible = False
                     RfidIsNewUpDown.Visible = False
-                    TextBox79.Visible = False
-                    TextBox53.Visible = False
-                    TextBox54.Visible = False
-                    TextBox57.Visible = False
+                    LastRFIDIsNewVal.Visible = False
+                    RFIDIP1.Visible = False
+                    RFIDIP2.Visible = False
+                    RFIDIP3.Visible = False
                     RfidIp1TextBox.Visible = False
                     RfidIp2TextBox.Visible = False
                     RfidIp3TextBox.Visible = False
-                    TextBox64.Visible = False
-                    TextBox71.Visible = False
-                    TextBox63.Visible = False
-                    TextBox76.Visible = False
+                    LastRFIDIP1Val.Visible = False
+                    LastRFIDIP2Val.Visible = False
+                    LastRFIDIP3Val.Visible = False
+                    WorkBook.Visible = False
                     WorkBookModeUpDown.Visible = False
-                    TextBox32.Visible = False
-                    ' TextBox94 holds "AltF4" after an older-format load and "Pro" after a
+                    LastWorkBookVal.Visible = False
+                    ' Pro holds "AltF4" after an older-format load and "Pro" after a
                     ' newer-format load.
-                    TextBox94.Text = "AltF4"
+                    Pro.Text = "AltF4"
                     _settingsFilePath = ImageOpenFileDialog.FileName
-                    AppFilePath.Text = _settingsFilePath
+                    TextBox1.Text = _settingsFilePath
                     ' The database path is the picked path with "Appett.ASI" replaced by
                     ' "AppSett.mdb". The two paths differ only when the picked path contains that
                     ' exact text.
@@ -86,9 +86,9 @@ Partial Public Class ChangeAppset
                             Access2007Connection.Open()
                         Catch ex As Exception
                             MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                            ' When Form1's AppFilePath holds this exact text, the whole
+                            ' When the login's PasswordTextBox holds this exact text, the whole
                             ' application ends instead of just leaving this handler.
-                            If Form1.AppFilePath.Text = "iliyazenmeto" Then
+                            If LoginForm.PasswordTextBox.Text = "iliyazenmeto" Then
                                 End
                             Else
                                 Exit Sub
@@ -107,7 +107,7 @@ Partial Public Class ChangeAppset
                         ' Only the first matching row is used. When the setting name is missing,
                         ' no row comes back and the control keeps whatever it showed before.
                         For Each row As DataRow In dta.Rows
-                            TextBox44.Text = row(0)
+                            LastNetDBNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -115,7 +115,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox81.Text = row(0)
+                            LastNetServerNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -123,7 +123,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox61.Text = row(0)
+                            LastSQLServerComputerNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -131,7 +131,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            SqlInstanceNameTextBox.Text = row(0)
+                            LastSQLServerInstanceNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -139,7 +139,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            DatabaseNameTextBox.Text = row(0)
+                            LastDataBaseNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -150,9 +150,9 @@ Partial Public Class ChangeAppset
                             ' The older format stores this flag as text. Only the exact string
                             ' "True" maps to 1; "False", "true" or any other value maps to 0.
                             If row(0) = "True" Then
-                                NumericUpDown17.Value = 1
+                                LastFullScreenVal.Value = 1
                             Else
-                                NumericUpDown17.Value = 0
+                                LastFullScreenVal.Value = 0
                             End If
                             Exit For
                         Next
@@ -162,9 +162,9 @@ Partial Public Class ChangeAppset
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
                             If row(0) = "True" Then
-                                NumericUpDown7.Value = 1
+                                LastAutoDetectionVal.Value = 1
                             Else
-                                NumericUpDown7.Value = 0
+                                LastAutoDetectionVal.Value = 0
                             End If
                             Exit For
                         Next
@@ -173,7 +173,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox25.Text = row(0)
+                            LastModeText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -184,7 +184,7 @@ Partial Public Class ChangeAppset
                             ' The stored text is converted to Decimal on assignment. A non-numeric
                             ' value, or one outside the control's range, throws to the outer
                             ' Catch.
-                            NumericUpDown20.Value = row(0)
+                            LastFPIsNewVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -192,7 +192,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox21.Text = row(0)
+                            LastFPIPVal.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -200,7 +200,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox31.Text = row(0)
+                            LastSecurityLevelVal.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -208,7 +208,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox37.Text = row(0)
+                            LastProVal.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -230,9 +230,9 @@ Partial Public Class ChangeAppset
                     DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
 
                 Else
-                    ' Cancelling the dialog ends the application only under the same AppFilePath
+                    ' Cancelling the dialog ends the application only under the same PasswordTextBox
                     ' marker. Otherwise the handler does nothing.
-                    If Form1.AppFilePath.Text = "iliyazenmeto" Then
+                    If LoginForm.PasswordTextBox.Text = "iliyazenmeto" Then
                         End
                     End If
                 End If
@@ -245,49 +245,49 @@ Partial Public Class ChangeAppset
                 ' branch hides.
                 If ImageOpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' Reverses the older branch's visibility: the newer-format fields are shown
-                    ' and TextBox28, 27 and 25 are hidden.
-                    TextBox33.Visible = True
+                    ' and the Mode row is hidden.
+                    NetDBname.Visible = True
                     NetDatabaseNameBox.Visible = True
-                    TextBox44.Visible = True
-                    TextBox50.Visible = True
+                    LastNetDBNameText.Visible = True
+                    NetServerName.Visible = True
                     NetServerNameBox.Visible = True
-                    TextBox81.Visible = True
-                    TextBox84.Visible = True
-                    TextBox86.Visible = True
-                    TextBox87.Visible = True
-                    TextBox88.Visible = True
-                    TextBox89.Visible = True
-                    TextBox90.Visible = True
-                    TextBox91.Visible = True
+                    LastNetServerNameText.Visible = True
+                    SMS.Visible = True
+                    SMSVal.Visible = True
+                    LastSMSVal.Visible = True
+                    Company.Visible = True
+                    CompanyVal.Visible = True
+                    LastCompanyVal.Visible = True
+                    Gym.Visible = True
                     GymModeUpDown.Visible = True
-                    TextBox93.Visible = True
-                    TextBox94.Visible = True
-                    TextBox38.Visible = True
-                    TextBox37.Visible = True
-                    TextBox11.Visible = True
+                    LastGymVal.Visible = True
+                    Pro.Visible = True
+                    ProVal.Visible = True
+                    LastProVal.Visible = True
+                    RFID.Visible = True
                     RfidModeInput.Visible = True
-                    TextBox23.Visible = True
-                    TextBox52.Visible = True
+                    LastRFIDVal.Visible = True
+                    RFIDIsNew.Visible = True
                     RfidIsNewUpDown.Visible = True
-                    TextBox79.Visible = True
-                    TextBox53.Visible = True
-                    TextBox54.Visible = True
-                    TextBox57.Visible = True
+                    LastRFIDIsNewVal.Visible = True
+                    RFIDIP1.Visible = True
+                    RFIDIP2.Visible = True
+                    RFIDIP3.Visible = True
                     RfidIp1TextBox.Visible = True
                     RfidIp2TextBox.Visible = True
                     RfidIp3TextBox.Visible = True
-                    TextBox64.Visible = True
-                    TextBox71.Visible = True
-                    TextBox63.Visible = True
-                    TextBox76.Visible = True
+                    LastRFIDIP1Val.Visible = True
+                    LastRFIDIP2Val.Visible = True
+                    LastRFIDIP3Val.Visible = True
+                    WorkBook.Visible = True
                     WorkBookModeUpDown.Visible = True
-                    TextBox32.Visible = True
-                    TextBox28.Visible = False
-                    TextBox27.Visible = False
-                    TextBox25.Visible = False
-                    TextBox94.Text = "Pro"
+                    LastWorkBookVal.Visible = True
+                    Mode.Visible = False
+                    ModeText.Visible = False
+                    LastModeText.Visible = False
+                    Pro.Text = "Pro"
                     _settingsFilePath = ImageOpenFileDialog.FileName
-                    AppFilePath.Text = _settingsFilePath
+                    TextBox1.Text = _settingsFilePath
                     ' SafeFileName is the bare file name, so the decoded copy goes into the same
                     ' folder under any picked name. For example, C:\cfg\X.ASI gives
                     ' C:\cfg\AppSett.mdb.
@@ -304,7 +304,7 @@ Partial Public Class ChangeAppset
 
                         Try
                             ' On an open failure this branch always just leaves the handler; there
-                            ' is no AppFilePath check here.
+                            ' is no PasswordTextBox check here.
                             Access2007Connection.Open()
                         Catch ex As Exception
                             MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
@@ -315,7 +315,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox44.Text = row(0)
+                            LastNetDBNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -323,7 +323,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox81.Text = row(0)
+                            LastNetServerNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -331,7 +331,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox61.Text = row(0)
+                            LastSQLServerComputerNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -342,7 +342,7 @@ Partial Public Class ChangeAppset
                             ' Only the instance name is checked for a database null. It may be
                             ' stored empty, and then the box keeps its previous text.
                             If row(0) IsNot System.DBNull.Value Then
-                                SqlInstanceNameTextBox.Text = row(0)
+                                LastSQLServerInstanceNameText.Text = row(0)
                             End If
                             Exit For
                         Next
@@ -351,7 +351,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            DatabaseNameTextBox.Text = row(0)
+                            LastDataBaseNameText.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -361,7 +361,7 @@ Partial Public Class ChangeAppset
                         For Each row As DataRow In dta.Rows
                             ' The newer format stores numbers here, so the value goes straight to
                             ' the up-down instead of being mapped from "True".
-                            NumericUpDown17.Value = row(0)
+                            LastFullScreenVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -369,7 +369,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            NumericUpDown7.Value = row(0)
+                            LastAutoDetectionVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -380,7 +380,7 @@ Partial Public Class ChangeAppset
                             ' These mode values are assigned to .Value, so the stored text must
                             ' convert to a number within each control's range; otherwise the outer
                             ' Catch is reached.
-                            TextBox90.Value = row(0)
+                            LastCompanyVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -388,7 +388,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox87.Value = row(0)
+                            LastSMSVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -396,7 +396,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox37.Value = row(0)
+                            LastProVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -404,7 +404,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox23.Value = row(0)
+                            LastRFIDVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -412,7 +412,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            textbox62.Value = row(0)
+                            LastFPVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -420,7 +420,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            MultiUsersModeUpDown.Value = row(0)
+                            LastMultiUsersVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -428,7 +428,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBoxConnType.Value = row(0)
+                            LastLANVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -436,7 +436,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            NumericUpDown20.Value = row(0)
+                            LastFPIsNewVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -444,7 +444,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox21.Text = row(0)
+                            LastFPIPVal.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -452,7 +452,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox31.Text = row(0)
+                            LastSecurityLevelVal.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -460,7 +460,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox93.Value = row(0)
+                            LastGymVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -468,7 +468,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox79.Value = row(0)
+                            LastRFIDIsNewVal.Value = row(0)
                             Exit For
                         Next
                         '############
@@ -476,7 +476,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox64.Text = row(0)
+                            LastRFIDIP1Val.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -484,7 +484,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox71.Text = row(0)
+                            LastRFIDIP2Val.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -492,7 +492,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox63.Text = row(0)
+                            LastRFIDIP3Val.Text = row(0)
                             Exit For
                         Next
                         '############
@@ -500,7 +500,7 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            TextBox32.Text = row(0)
+                            LastWorkBookVal.Text = row(0)
                             Exit For
                         Next
                         '############

@@ -17,7 +17,7 @@ Partial Public Class ChangeAppset
     ''' settings file, rebuild it from the .mdb, then delete the .mdb. This one ignores the layout
     ''' radio and writes NetDBname in the Settings table.
     ''' </summary>
-    Private Sub SaveNetDatabaseNameClick(sender As System.Object, e As System.EventArgs)
+    Private Sub SaveNetDatabaseNameClick(sender As System.Object, e As System.EventArgs) Handles NetDBname.Click
         Try
             ' The connection below opens the .mdb path, so this call has to produce that file
             ' first.
@@ -63,7 +63,7 @@ Partial Public Class ChangeAppset
     ''' Same cycle as the NetDBname handler, writing NetServerName. It also ignores the layout
     ''' radio.
     ''' </summary>
-    Private Sub SaveNetServerNameClick(sender As System.Object, e As System.EventArgs)
+    Private Sub SaveNetServerNameClick(sender As System.Object, e As System.EventArgs) Handles NetServerName.Click
         Try
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
@@ -96,7 +96,7 @@ Partial Public Class ChangeAppset
     ''' Writes the SQL Server computer name. The setting name depends on the layout: 'SQL Server
     ''' Computer Name' or 'SQLServerComputerName'.
     ''' </summary>
-    Private Sub SaveSqlComputerNameClick(sender As System.Object, e As System.EventArgs)
+    Private Sub SaveSqlComputerNameClick(sender As System.Object, e As System.EventArgs) Handles SQLServerComputerName.Click
         Try
             If ApplicationSettingsRadio.Checked = True Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
@@ -156,7 +156,7 @@ Partial Public Class ChangeAppset
     ''' Writes the SQL Server instance name. The setting name depends on the layout: 'SQL Server
     ''' Instance Name' or 'SQLServerInstanceName'.
     ''' </summary>
-    Private Sub SaveSqlInstanceNameClick(sender As System.Object, e As System.EventArgs)
+    Private Sub SaveSqlInstanceNameClick(sender As System.Object, e As System.EventArgs) Handles SQLServerInstanceName.Click
         Try
             If ApplicationSettingsRadio.Checked = True Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
@@ -214,7 +214,7 @@ Partial Public Class ChangeAppset
     ''' Writes the database name and also changes ModeNumeric's upper limit to match the chosen
     ''' layout.
     ''' </summary>
-    Private Sub SaveDatabaseNameClick(sender As System.Object, e As System.EventArgs)
+    Private Sub SaveDatabaseNameClick(sender As System.Object, e As System.EventArgs) Handles DataBaseName.Click
         Try
             If ApplicationSettingsRadio.Checked = True Then
                 ' This is set before any file work, so the new limit stays even if the save later
@@ -281,7 +281,7 @@ Partial Public Class ChangeAppset
     ''' Writes the full-screen option. Its stored form depends on the layout: 'True'/'False' text in
     ''' [Application Settings], the number as text in Settings.
     ''' </summary>
-    Private Sub SaveFullScreenClick(sender As System.Object, e As System.EventArgs)
+    Private Sub SaveFullScreenClick(sender As System.Object, e As System.EventArgs) Handles FullScreen.Click
         Try
             If ApplicationSettingsRadio.Checked = True Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
@@ -327,6 +327,152 @@ Partial Public Class ChangeAppset
                     ' CStr formats the Decimal with the current culture, so a whole value of 1 is
                     ' stored as '1'.
                     OleCmAge.CommandText = "UPDATE Settings SET SettingValue='" & CStr(FullScreenNumeric.Value) & "' WHERE SettingName='FullScreen'"
+                    OleCmAge.ExecuteNonQuery()
+                    OleconAge.Close()
+                End Using
+                DeleteOriginalFile(_settingsFilePath)
+                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+            End If
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Writes the application mode of the older layout, 'Application Mode'; only that layout shows the Mode row.
+    ''' </summary>
+    Private Sub SaveModeClick(sender As System.Object, e As System.EventArgs) Handles Mode.Click
+        Try
+            ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
+            Using OleconAge As New OleDbConnection(ConStr)
+                Dim OleCmAge As New OleDbCommand()
+                OleCmAge.Connection = OleconAge
+                OleCmAge.CommandType = CommandType.Text
+                Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Try
+                    OleconAge.Open()
+                Catch ex As Exception
+                    MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    Exit Sub
+                End Try
+                OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='Application Mode'"
+                OleCmAge.Parameters.AddWithValue("@SettingValue", Me.ModeText.Text)
+                OleCmAge.ExecuteNonQuery()
+                OleconAge.Close()
+            End Using
+            DeleteOriginalFile(_settingsFilePath)
+            BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+            DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes the AutoDetection row: 'Fingerprint Verification Module Enabled' as 'True'/'False' in the older layout,
+    ''' 'AutoDetection' as a number in the newer one.
+    ''' </summary>
+    Private Sub SaveAutoDetectionClick(sender As System.Object, e As System.EventArgs) Handles AutoDetection.Click
+        Try
+            If ApplicationSettingsRadio.Checked = True Then
+                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
+                Using OleconAge As New OleDbConnection(ConStr)
+                    Dim OleCmAge As New OleDbCommand()
+                    OleCmAge.Connection = OleconAge
+                    OleCmAge.CommandType = CommandType.Text
+                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                    Try
+                        OleconAge.Open()
+                    Catch ex As Exception
+                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                        Exit Sub
+                    End Try
+                    OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='Fingerprint Verification Module Enabled'"
+                    OleCmAge.Parameters.AddWithValue("@SettingValue", If(ModeNumeric.Value = 0, "False", "True"))
+                    OleCmAge.ExecuteNonQuery()
+                    OleconAge.Close()
+                End Using
+                DeleteOriginalFile(_settingsFilePath)
+                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+            Else
+                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
+                Using OleconAge As New OleDbConnection(ConStr)
+                    Dim OleCmAge As New OleDbCommand()
+                    OleCmAge.Connection = OleconAge
+                    OleCmAge.CommandType = CommandType.Text
+                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                    Try
+                        OleconAge.Open()
+                    Catch ex As Exception
+                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                        Exit Sub
+                    End Try
+                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='AutoDetection'"
+                    OleCmAge.Parameters.AddWithValue("@SettingValue", CStr(ModeNumeric.Value))
+                    OleCmAge.ExecuteNonQuery()
+                    OleconAge.Close()
+                End Using
+                DeleteOriginalFile(_settingsFilePath)
+                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+            End If
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes the Pro row: 'Alt F4 Enabled' in the older layout, 'ProfessionalMode' in the newer one.
+    ''' </summary>
+    Private Sub SaveProClick(sender As System.Object, e As System.EventArgs) Handles Pro.Click
+        Try
+            If ApplicationSettingsRadio.Checked = True Then
+                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
+                Using OleconAge As New OleDbConnection(ConStr)
+                    Dim OleCmAge As New OleDbCommand()
+                    OleCmAge.Connection = OleconAge
+                    OleCmAge.CommandType = CommandType.Text
+                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                    Try
+                        OleconAge.Open()
+                    Catch ex As Exception
+                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                        Exit Sub
+                    End Try
+                    OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='Alt F4 Enabled'"
+                    OleCmAge.Parameters.AddWithValue("@SettingValue", CStr(ProVal.Value))
+                    OleCmAge.ExecuteNonQuery()
+                    OleconAge.Close()
+                End Using
+                DeleteOriginalFile(_settingsFilePath)
+                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+            Else
+                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
+                Using OleconAge As New OleDbConnection(ConStr)
+                    Dim OleCmAge As New OleDbCommand()
+                    OleCmAge.Connection = OleconAge
+                    OleCmAge.CommandType = CommandType.Text
+                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                    Try
+                        OleconAge.Open()
+                    Catch ex As Exception
+                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                        Exit Sub
+                    End Try
+                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='ProfessionalMode'"
+                    OleCmAge.Parameters.AddWithValue("@SettingValue", CStr(ProVal.Value))
                     OleCmAge.ExecuteNonQuery()
                     OleconAge.Close()
                 End Using

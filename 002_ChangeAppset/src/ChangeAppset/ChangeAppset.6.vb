@@ -15,7 +15,7 @@ Partial Public Class ChangeAppset
     ''' Saves the GymMode value. It unpacks the protected file into a plain database, inserts or
     ''' updates one row in Settings, then rebuilds the protected file and removes the plain copy.
     ''' </summary>
-    Private Sub SaveGymMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveGymMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Gym.Click
         Try
             ' The plain database is rebuilt from the protected file before every save, so each
             ' save works on a fresh copy.
@@ -69,7 +69,7 @@ Partial Public Class ChangeAppset
     ''' <summary>
     ''' Same steps as SaveGymMode, for the RFIDIsNew setting.
     ''' </summary>
-    Private Sub SaveRfidIsNew(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveRfidIsNew(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RFIDIsNew.Click
         Try
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
@@ -109,7 +109,7 @@ Partial Public Class ChangeAppset
     ''' <summary>
     ''' Saves the first reader address. Nothing is unpacked or written when the address check fails.
     ''' </summary>
-    Private Sub SaveRfidIp1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveRfidIp1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RFIDIP1.Click
         Try
             If RfidIp1TextBox.Text.Split(".").Length = 4 Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
@@ -153,7 +153,7 @@ Partial Public Class ChangeAppset
     ''' <summary>
     ''' Same steps and four-part check as SaveRfidIp1, for the second reader address.
     ''' </summary>
-    Private Sub SaveRfidIp2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveRfidIp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RFIDIP2.Click
         Try
             If RfidIp2TextBox.Text.Split(".").Length = 4 Then
 
@@ -196,7 +196,7 @@ Partial Public Class ChangeAppset
     ''' <summary>
     ''' Same steps and four-part check as SaveRfidIp1, for the third reader address.
     ''' </summary>
-    Private Sub SaveRfidIp3(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveRfidIp3(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RFIDIP3.Click
         Try
             If RfidIp3TextBox.Text.Split(".").Length = 4 Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
@@ -239,7 +239,7 @@ Partial Public Class ChangeAppset
     ''' <summary>
     ''' Same steps as SaveGymMode, for the WorkBookMode setting.
     ''' </summary>
-    Private Sub SaveWorkBookMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveWorkBookMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WorkBook.Click
         Try
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
@@ -275,6 +275,120 @@ Partial Public Class ChangeAppset
         End Try
 
     End Sub
+    ''' <summary>
+    ''' Same steps as SaveGymMode, for the CompanyMode setting.
+    ''' </summary>
+    Private Sub SaveCompanyMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Company.Click
+        Try
+            ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
+            Using cn As New OleDbConnection(strConnection)
+                Dim cmd As New OleDbCommand
+                cmd.Connection = cn
+                cmd.CommandType = Data.CommandType.Text
+                Dim da As New OleDbDataAdapter(cmd)
+                Try
+                    cn.Open()
+                Catch ex As Exception
+                    MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    Exit Sub
+                End Try
+                Dim dt As New DataTable
+                cmd.CommandText = "SELECT * FROM Settings WHERE SettingName='CompanyMode'"
+                da.Fill(dt)
+                If dt.Rows.Count = 0 Then
+                    cmd.CommandText = "INSERT INTO Settings  (SettingValue,SettingName)VALUES(? ,'CompanyMode')"
+                Else
+                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='CompanyMode'"
+                End If
+                cmd.Parameters.AddWithValue("@SettingValue", CStr(CompanyVal.Value))
+                cmd.ExecuteNonQuery()
+                cn.Close()
+            End Using
+            DeleteOriginalFile(_settingsFilePath)
+            BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+            DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Same steps as SaveGymMode, for the SMSMode setting.
+    ''' </summary>
+    Private Sub SaveSmsMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SMS.Click
+        Try
+            ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
+            Using cn As New OleDbConnection(strConnection)
+                Dim cmd As New OleDbCommand
+                cmd.Connection = cn
+                cmd.CommandType = Data.CommandType.Text
+                Dim da As New OleDbDataAdapter(cmd)
+                Try
+                    cn.Open()
+                Catch ex As Exception
+                    MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    Exit Sub
+                End Try
+                Dim dt As New DataTable
+                cmd.CommandText = "SELECT * FROM Settings WHERE SettingName='SMSMode'"
+                da.Fill(dt)
+                If dt.Rows.Count = 0 Then
+                    cmd.CommandText = "INSERT INTO Settings  (SettingValue,SettingName)VALUES(? ,'SMSMode')"
+                Else
+                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SMSMode'"
+                End If
+                cmd.Parameters.AddWithValue("@SettingValue", CStr(SMSVal.Value))
+                cmd.ExecuteNonQuery()
+                cn.Close()
+            End Using
+            DeleteOriginalFile(_settingsFilePath)
+            BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+            DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Same steps as SaveGymMode, for the MultiUsersMode setting.
+    ''' </summary>
+    Private Sub SaveMultiUsersMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MultiUsers.Click
+        Try
+            ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
+            Using cn As New OleDbConnection(strConnection)
+                Dim cmd As New OleDbCommand
+                cmd.Connection = cn
+                cmd.CommandType = Data.CommandType.Text
+                Dim da As New OleDbDataAdapter(cmd)
+                Try
+                    cn.Open()
+                Catch ex As Exception
+                    MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    Exit Sub
+                End Try
+                Dim dt As New DataTable
+                cmd.CommandText = "SELECT * FROM Settings WHERE SettingName='MultiUsersMode'"
+                da.Fill(dt)
+                If dt.Rows.Count = 0 Then
+                    cmd.CommandText = "INSERT INTO Settings  (SettingValue,SettingName)VALUES(? ,'MultiUsersMode')"
+                Else
+                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='MultiUsersMode'"
+                End If
+                cmd.Parameters.AddWithValue("@SettingValue", CStr(MultiUsersVal.Value))
+                cmd.ExecuteNonQuery()
+                cn.Close()
+            End Using
+            DeleteOriginalFile(_settingsFilePath)
+            BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
+            DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+    End Sub
     Private Sub EmptyEventHandler(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
@@ -285,7 +399,18 @@ Partial Public Class ChangeAppset
         ChangeAppset_Load()
     End Sub
 
-    Private Sub ForwardButton7Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ''' <summary>
+    ''' Shows the login dialog before the main form appears.
+    ''' </summary>
+    Private Sub ChangeAppset_Load()
+        LoginForm.ShowDialog()
+    End Sub
+
+    Private Sub OpenAdminForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdminMenuItem.Click
+        ChangeAppset1.Show()
+    End Sub
+
+    Private Sub ForwardButton7Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Button7_Click()
     End Sub
 #End Region

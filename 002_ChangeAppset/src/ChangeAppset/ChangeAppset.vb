@@ -100,6 +100,10 @@ Partial Public Class ChangeAppset
     Friend WithEvents WorkBookVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents WorkBook As System.Windows.Forms.Button
     Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents AdminMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ToolsMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents SepMenuItem As System.Windows.Forms.MenuItem
 
     Public ImageOpenFileDialog As New OpenFileDialog
 

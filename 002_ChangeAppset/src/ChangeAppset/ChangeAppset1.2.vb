@@ -8,7 +8,7 @@ Partial Public Class ChangeAppset1
     ''' fills the form from the Settings table, and writes the encoded file back from that database.
     ''' For partners that match the check below, it also reads page activation from the SQL Server.
     ''' </summary>
-    Public Sub BrowsButt_Click()
+    Public Sub BrowsButt_Click() Handles BrowsButt.Click
 
         Try
             ' _formLoaded stays False until every step has finished. An early Return or any
@@ -17,34 +17,23 @@ Partial Public Class ChangeAppset1
             Dim dt As New DataTable
             If OpenFileDialog2disk.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                TextBox3.Visible = True
-                TextBox4.Visible = True
-                TextBox10.Visible = True
-                TextBox8.Visible = True
-                TextBox6.Visible = True
-                TextBox11.Visible = True
-                ComboBox3.Visible = True
-                TextBox7.Visible = True
-                CheckedListBox2.Visible = True
-                NumericUpDown4.Visible = True
-                CheckedListBox1.Visible = True
-                CheckedListBox8.Visible = True
-                CheckedListBox3.Visible = True
-                CheckedListBox4.Visible = True
-                txtPrinterName.Visible = True
-                CheckedListBox6.Visible = True
-                CheckedListBox7.Visible = True
-                FastPrinting.Visible = True
+                SQLServerUsernameText.Visible = True
+                LastSQLServerUsernameText.Visible = True
+                LastSQLServerPasswordText.Visible = True
+                LastCashEnabledVal.Visible = True
+                LastElsePrintVal.Visible = True
+                LastPrinterNameVal.Visible = True
+                LastFastPrintVal.Visible = True
 
-                file = OpenFileDialog2disk.FileName
-                MappathTextBox.Text = file
+                SettingsFilePath = OpenFileDialog2disk.FileName
+                TextBox1.Text = SettingsFilePath
 
                 ' The database path swaps the file name for AppSett.mdb. For example,
                 ' C:\Kiosk\App.dat becomes C:\Kiosk\AppSett.mdb. The same path is rebuilt below
                 ' for the connection, the re-encode and the delete.
-                ReverseFile(file, file.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"))
+                ReverseFile(SettingsFilePath, SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"))
 
-                Dim conStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
+                Dim conStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
                 Using cn As New OleDb.OleDbConnection(conStr)
                     Dim cmd As New OleDb.OleDbCommand
                     cmd.Connection = cn
@@ -65,174 +54,174 @@ Partial Public Class ChangeAppset1
                     ' if a name appears twice, the later row wins.
                     For Each dr1 As DataRow In dt.Rows
                         If dr1(1) = "SQLServerUsername" Then
-                            TextBox10.Text = dr1(0)
+                            LastSQLServerUsernameText.Text = dr1(0)
                         End If
 
                         If dr1(1) = "SQLServerPassword" Then
-                            TextBox11.Text = dr1(0)
+                            LastSQLServerPasswordText.Text = dr1(0)
                         End If
 
                         If dr1(1) = "SQLServerComputerName" Then
-                            TextBox2.Text = dr1(0)
+                            LastSQLServerComputerNameText.Text = dr1(0)
                         End If
 
                         ' A null instance name leaves TextBox1 with its previous text.
                         If dr1(1) = "SQLServerInstanceName" AndAlso dr1(0) IsNot DBNull.Value Then
-                            TextBox1.Text = dr1(0)
+                            LastSQLServerInstanceNameText.Text = dr1(0)
                         End If
 
                         If dr1(1) = "DatabaseName" Then
-                            txtDatabaseName.Text = dr1(0)
+                            LastDataBaseNameText.Text = dr1(0)
                         End If
 
                         If dr1(1) = "SmilingPort" Then
                             ' A value such as "COM3" is stored as 3. A number outside the
                             ' control's Minimum and Maximum throws, which jumps to the outer Catch
                             ' and skips every later step.
-                            NumericUpDown1.Value = dr1(0).ToString.Replace("COM", "")
+                            LastSmilingPortVal.Value = dr1(0).ToString.Replace("COM", "")
                         End If
                         If dr1(1) = "BoardPort" Then
-                            NumericUpDown2.Value = dr1(0).ToString.Replace("COM", "")
+                            LastBoardPortVal.Value = dr1(0).ToString.Replace("COM", "")
                         End If
                         If dr1(1) = "StandByTimeInterval" Then
-                            standByTImeIntervalNum.Value = dr1(0)
+                            LastStandByTimeIntervalVal.Value = dr1(0)
                         End If
 
                         If dr1(1) = "NaghdEnabled" Then
                             ' The stored value may be either a list value or a Boolean. If
                             ' assigning it directly throws, it is read as a Boolean instead.
                             Try
-                                CheckedListBox2.SelectedValue = dr1(0)
+                                LastCashEnabledVal.SelectedValue = dr1(0)
                             Catch ex As Exception
                                 ' True maps to 3 and False maps to 0.
                                 If dr1(0) Then
-                                    CheckedListBox2.SelectedValue = 3
+                                    LastCashEnabledVal.SelectedValue = 3
                                 Else
-                                    CheckedListBox2.SelectedValue = 0
+                                    LastCashEnabledVal.SelectedValue = 0
                                 End If
                             End Try
                         End If
 
                         If dr1(1) = "POSEnabled" Then
                             Try
-                                POSActivation.SelectedValue = dr1(0)
+                                LastPOSEnabledVal.SelectedValue = dr1(0)
                             Catch ex As Exception
                                 ' This uses the same Boolean fallback as NaghdEnabled: True maps
                                 ' to 3 and False maps to 0.
                                 If dr1(0) Then
-                                    POSActivation.SelectedValue = 3
+                                    LastPOSEnabledVal.SelectedValue = 3
                                 Else
-                                    POSActivation.SelectedValue = 0
+                                    LastPOSEnabledVal.SelectedValue = 0
                                 End If
                             End Try
 
                         End If
                         If dr1(1) = "PrinterIP" Then
-                            TextBox5.Text = dr1(0)
+                            LastPrinterIPVal.Text = dr1(0)
                         End If
                         If dr1(1) = "SecurityLevel" Then
-                            TxtSecurityLevel.Text = dr1(0)
+                            LastSecurityLevelVal.Text = dr1(0)
                         End If
                         If dr1(1) = "ElsePrint" Then
-                            CheckedListBox4.Checked = dr1(0)
+                            LastElsePrintVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "PrinterName" Then
-                            txtPrinterName.Text = dr1(0)
+                            LastPrinterNameVal.Text = dr1(0)
                         End If
                         If dr1(1) = "FastPrint" Then
-                            FastPrinting.Checked = dr1(0)
+                            LastFastPrintVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "LastUpdate" Then
-                            txtLastUpdate.Text = dr1(0)
+                            LastLastUpdateVal.Text = dr1(0)
                         End If
                         If dr1(1) = "TouchVal" Then
-                            Touch.Checked = dr1(0)
+                            LastTouchVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "POSIP" Then
-                            TextBox12.Text = dr1(0)
+                            LastPOSIPVal.Text = dr1(0)
                         End If
                         If dr1(1) = "WebCam" Then
-                            WebCamCheckBox.Checked = dr1(0)
+                            LastWebCamVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "SMS" Then
-                            SMScheckbox1.Checked = dr1(0)
+                            LastSMSVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "DisplayType" Then
-                            DisplayTypeCOmbo.SelectedValue = dr1(0)
+                            LastDisplayTypeVal.SelectedValue = dr1(0)
                         End If
                         If dr1(1) = "PriceUnit" Then
-                            PriceUnitCombo.SelectedValue = dr1(0)
+                            LastPriceUnitVal.SelectedValue = dr1(0)
                         End If
                         If dr1(1) = "SelectedLanguage" Then
                             LastSelectedLanguageComboBox.SelectedValue = dr1(0)
                         End If
 
                         If dr1(1) = "ImageNecessary" Then
-                            ImageNecessaryCheckBox.Checked = dr1(0)
+                            LastImageNecessaryVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "PrintType" Then
-                            PrintTypeCombo.SelectedValue = dr1(0)
+                            LastPrintTypeVal.SelectedValue = dr1(0)
                         End If
                         If dr1(1) = "Phone" Then
-                            cbPhone.Checked = dr1(0)
+                            LastPhoneVal.Checked = dr1(0)
                         End If
 
                         If dr1(1) = "TestStatus" Then
-                            cbTestStatus.Checked = dr1(0)
+                            LastTestStatusVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "KioskPrint" Then
-                            cbKioskPrint.Checked = dr1(0)
+                            LastKioskPrintVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "Language" Then
-                            cbLanguage.Checked = dr1(0)
+                            LastLanguageVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "BarcodeOrGoodID" Then
-                            cbBarcodeOrGoodID.SelectedItem = dr1(0)
+                            LastBarcodeOrGoodIDVal.SelectedItem = dr1(0)
                         End If
                         If dr1(1) = "StoreID" Then
-                            txtStoreID.Value = dr1(0)
+                            LastStoreIDVal.Value = dr1(0)
                         End If
                         If dr1(1) = "MelliCode" Then
-                            chbMelliCode.Checked = dr1(0)
+                            LastMelliCodeVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "BonEnabled" Then
-                            Me.chbBonActivation.Checked = dr1(0)
+                            Me.LastBonEnabledVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "CreditEnabled" Then
-                            Me.chbCreditActivation.Checked = dr1(0)
+                            Me.LastCreditEnabledVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "PartnerName" Then
-                            cbPartnerCo.SelectedItem = dr1(0)
+                            LastPartnerComVal.SelectedItem = dr1(0)
                         End If
                         If dr1(1) = "AmountChecking" Then
-                            cbAmountChecking.Checked = dr1(0)
+                            LastAmountCheckingVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "GetGuestNumber" Then
-                            cbGetGuestNumber.Checked = dr1(0)
+                            LastGetGuestNumberVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "GetTableNumber" Then
-                            cbGetTableNumber.Checked = dr1(0)
+                            LastGetTableNumberVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "ExibitionMode" Then
-                            cbExibitionMode.Checked = dr1(0)
+                            LastExibitionModeVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "WeightMode" Then
                             ' WeightMode is stored as a list position, not as a value.
-                            cbWeightMode.SelectedIndex = dr1(0)
+                            LastWeightModeVal.SelectedIndex = dr1(0)
                         End If
                         If dr1(1) = "GetLog" Then
-                            getlogChb.Checked = dr1(0)
+                            LastGetLogVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "POSTest" Then
-                            cbPOSTest.Checked = dr1(0)
+                            LastPOSTestVal.Checked = dr1(0)
                         End If
 
                         If dr1(1) = "TrailActive" Then
-                            chbTrial.Checked = dr1(0)
+                            LastTrailVal.Checked = dr1(0)
                         End If
 
                         If dr1(1) = "NewVerification" Then
-                            chbNewVerification.Checked = dr1(0)
+                            LastNewVerificationVal.Checked = dr1(0)
                         End If
                     Next
                     cn.Close()
@@ -240,21 +229,21 @@ Partial Public Class ChangeAppset1
                 ' These three steps run only after the Using block has closed the Jet connection.
                 ' The encoded file is rebuilt at its original path from the decoded database, and
                 ' then the database is removed.
-                DeleteOriginalFile(file)
-                BuildTelsarexFormatFile(file.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"), file)
-                DeleteOriginalFile(file.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"))
-                TextBox4.Focus()
+                DeleteOriginalFile(SettingsFilePath)
+                BuildTelsarexFormatFile(SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"), SettingsFilePath)
+                DeleteOriginalFile(SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"))
+                SQLServerUsernameText.Focus()
                 ' Only these partner values query the SQL Server: none, DBNull, "Valtetec", "Non"
                 ' or an empty string. Any other partner takes the Else branch.
-                If cbPartnerCo.SelectedItem Is Nothing OrElse cbPartnerCo.SelectedItem Is DBNull.Value OrElse (cbPartnerCo.SelectedItem = "Valtetec" Or cbPartnerCo.SelectedItem = "Non" Or cbPartnerCo.SelectedItem = "") Then
+                If LastPartnerComVal.SelectedItem Is Nothing OrElse LastPartnerComVal.SelectedItem Is DBNull.Value OrElse (LastPartnerComVal.SelectedItem = "Valtetec" Or LastPartnerComVal.SelectedItem = "Non" Or LastPartnerComVal.SelectedItem = "") Then
                     Dim smsbuilder As New SqlClient.SqlConnectionStringBuilder
                     ' The data source is built as server\instance, with backslashes removed from
                     ' the instance. For example, "POS01" and "\SQLEXPRESS" become
                     ' "POS01\SQLEXPRESS".
-                    smsbuilder.DataSource = TextBox2.Text & "\" & TextBox1.Text.Replace("\", "")
-                    smsbuilder.InitialCatalog = txtDatabaseName.Text
-                    smsbuilder.UserID = TextBox10.Text
-                    smsbuilder.Password = TextBox11.Text
+                    smsbuilder.DataSource = LastSQLServerComputerNameText.Text & "\" & LastSQLServerInstanceNameText.Text.Replace("\", "")
+                    smsbuilder.InitialCatalog = LastDataBaseNameText.Text
+                    smsbuilder.UserID = LastSQLServerUsernameText.Text
+                    smsbuilder.Password = LastSQLServerPasswordText.Text
                     ' A 5-second connect timeout keeps an unreachable server from holding the form
                     ' for the default 15 seconds.
                     smsbuilder.ConnectTimeout = 5
@@ -352,8 +341,8 @@ Partial Public Class ChangeAppset1
                 Else
                     ' For other partners no server query runs, and the page checkboxes are left as
                     ' they were.
-                    NumericUpDown2.Minimum = 0
-                    NumericUpDown3.Minimum = 0
+                    LastBoardPortVal.Minimum = 0
+                    BoardPortVal.Minimum = 0
                 End If
 
             End If

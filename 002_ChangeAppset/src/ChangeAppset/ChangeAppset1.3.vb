@@ -11,16 +11,26 @@ Partial Public Class ChangeAppset1
     ''' Name. A button with no branch leaves CommandText empty, so ExecuteNonQuery throws and the
     ''' outer Catch shows the exception.
     ''' </summary>
-    Private Sub SaveSettings(ByVal sender As Button, ByVal e As EventArgs)
+    Private Sub SaveSettings(ByVal sender As Button, ByVal e As EventArgs) Handles UserButt.Click, PassButt.Click, SQLServerComputerName.Click, SQLServerInstanceName.Click, _
+        DataBaseName.Click, KioskPrintButt.Click, ElsePrintButt.Click, TestStatusButt.Click, _
+        Touch.Click, FastPrint.Click, GetLogButt.Click, POSTestButt.Click, _
+        NewVerificationButt.Click, TrailButt.Click, SmillingPortButt.Click, BoardPortButt.Click, _
+        SecurityLevel.Click, StoreIDButt.Click, StandByTimeIntervalButt.Click, PrinterIPButt.Click, _
+        PrinterNameButt.Click, PrintTypeButt.Click, WeightModeButt.Click, LastUpdateButt.Click, _
+        POSIPButt.Click, DisplayTypeButt.Click, PriceUnitButt.Click, BarcodeOrGoodIDButt.Click, _
+        LanguageButt.Click, SelectedLanguageButton.Click, ImageNecessaryButt.Click, WebCamButt.Click, _
+        SMSButt.Click, CashEnabledButt.Click, POSEnabledButt.Click, BonEnabledButt.Click, _
+        CreditEnabledButt.Click, PhoneButt.Click, MelliCodeButt.Click, ExibitionModeButt.Click, _
+        GetTableNumberButt.Click, PartnerComButt.Click, AmountCheckingButt.Click, GetGuestNumberButt.Click
         Try
-            ' String.Replace is case-sensitive, so FilePath must contain "Appett.ASI" exactly as
-            ' written here. Otherwise Replace returns FilePath unchanged and the decoded target is
+            ' String.Replace is case-sensitive, so SettingsFilePath must contain "Appett.ASI" exactly as
+            ' written here. Otherwise Replace returns SettingsFilePath unchanged and the decoded target is
             ' the same path as the encoded source.
-            ReverseFile(FilePath, FilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            ReverseFile(SettingsFilePath, SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             ' The Jet 4.0 OLE DB provider exists only as a 32-bit component, so the process must
             ' run as x86 for Open to succeed. The Data Source must be the same path that
             ' ReverseFile wrote.
-            Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & FilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD"
+            Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD"
             Dim Conn As New OleDbConnection(ConStr)
             ' Using disposes the connection even when a branch throws, which releases Jet's lock
             ' on the .mdb before the outer Catch runs.
@@ -45,26 +55,26 @@ Partial Public Class ChangeAppset1
                 End Try
                 ' The first five branches only UPDATE. If the named row is missing, the statement
                 ' affects zero rows, raises no error, and the success message is still shown.
-                If sender.Name = btnUsername.Name Then
+                If sender.Name = UserButt.Name Then
                     Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerUsername'"
                     ' OLE DB binds parameters by position to the ? markers and ignores the
                     ' "@SettingValue" name. Each statement has exactly one marker, so exactly one
                     ' parameter is added. Adding another marker needs another parameter, added in
                     ' the same order.
-                    Comm.Parameters.AddWithValue("@SettingValue", txtUsername.Text)
-                ElseIf sender.Name = btnPassword.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", SQLServerUsernameText.Text)
+                ElseIf sender.Name = PassButt.Name Then
                     Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerPassword'"
-                    Comm.Parameters.AddWithValue("@SettingValue", txtPassword.Text)
-                ElseIf sender.Name = btnComputerName.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", SQLServerPasswordText.Text)
+                ElseIf sender.Name = SQLServerComputerName.Name Then
                     Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerComputerName'"
-                    Comm.Parameters.AddWithValue("@SettingValue", SqlComputerNameBox.Text)
-                ElseIf sender.Name = btnInstanceName.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", SQLServerComputerNameText.Text)
+                ElseIf sender.Name = SQLServerInstanceName.Name Then
                     Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerInstanceName'"
-                    Comm.Parameters.AddWithValue("@SettingValue", SqlInstanceNameBox.Text)
-                ElseIf sender.Name = btnDatabaseName.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", SQLServerInstanceNameText.Text)
+                ElseIf sender.Name = DataBaseName.Name Then
                     Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='DatabaseName'"
-                    Comm.Parameters.AddWithValue("@SettingValue", DatabaseNameBox.Text)
-                ElseIf sender.Name = btnFastPrint.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", DataBaseNameText.Text)
+                ElseIf sender.Name = FastPrint.Name Then
                     ' The table is filled only to count matching rows. It decides between INSERT
                     ' when there are none and UPDATE otherwise. When duplicates of the name exist,
                     ' the UPDATE rewrites all of them.
@@ -81,8 +91,8 @@ Partial Public Class ChangeAppset1
                     End If
                     ' CStr of a Boolean stores "True" or "False", so checkbox settings are saved
                     ' as those words, not as 1/0.
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbFastPrint.Checked))
-                ElseIf sender.Name = btnTouch.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(FastPrintVal.Checked))
+                ElseIf sender.Name = Touch.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='TouchVal'"
                     Da.Fill(dt)
@@ -91,8 +101,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='TouchVal'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbTouch.Checked))
-                ElseIf sender.Name = btnSmilingCom.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(TouchVal.Checked))
+                ElseIf sender.Name = SmillingPortButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='SmilingPort'"
                     Da.Fill(dt)
@@ -103,8 +113,8 @@ Partial Public Class ChangeAppset1
                     End If
                     ' The port number is prefixed to form the port name, e.g. a value of 3 is
                     ' stored as "COM3".
-                    Comm.Parameters.AddWithValue("@SettingValue", "COM" & txtSmilingCom.Value)
-                ElseIf sender.Name = btnBoardComm.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", "COM" & SmilingPortVal.Value)
+                ElseIf sender.Name = BoardPortButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='BoardPort'"
                     Da.Fill(dt)
@@ -113,8 +123,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='BoardPort'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", "COM" & txtBoardComm.Value)
-                ElseIf sender.Name = btnEnableNaghd.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", "COM" & BoardPortVal.Value)
+                ElseIf sender.Name = CashEnabledButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='NaghdEnabled'"
                     Da.Fill(dt)
@@ -125,8 +135,8 @@ Partial Public Class ChangeAppset1
                     End If
                     ' Concatenating with "" turns a missing selection (Nothing) into an empty
                     ' string, so the parameter is never Nothing.
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & cmbEnableNaghd.SelectedValue))
-                ElseIf sender.Name = btnStandByInterval.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & CashEnabledVal.SelectedValue))
+                ElseIf sender.Name = StandByTimeIntervalButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='StandByTimeInterval'"
                     Da.Fill(dt)
@@ -136,9 +146,9 @@ Partial Public Class ChangeAppset1
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='StandByTimeInterval'"
                     End If
                     ' CStr formats the number with the current culture.
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(txtStandByInterval.Value))
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(StandByTimeIntervalVal.Value))
 
-                ElseIf sender.Name = btnPrinterIP.Name Then
+                ElseIf sender.Name = PrinterIPButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='PrinterIP'"
                     Da.Fill(dt)
@@ -147,8 +157,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='PrinterIP'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", txtPrinterIP.Text)
-                ElseIf sender.Name = btnElse.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", PrinterIPVal.Text)
+                ElseIf sender.Name = ElsePrintButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='ElsePrint'"
                     Da.Fill(dt)
@@ -157,8 +167,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='ElsePrint'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbElse.Checked))
-                ElseIf sender.Name = btnPrinterName.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(ElsePrintVal.Checked))
+                ElseIf sender.Name = PrinterNameButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='PrinterName'"
                     Da.Fill(dt)
@@ -167,8 +177,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='PrinterName'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", txtPrinterName.Text)
-                ElseIf sender.Name = btnSecurityLevel.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", PrinterNameVal.Text)
+                ElseIf sender.Name = SecurityLevel.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='SecurityLevel'"
                     Da.Fill(dt)
@@ -177,8 +187,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SecurityLevel'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(SecurityLevelInput.Value))
-                ElseIf sender.Name = btnNewUpdate.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(SecurityLevelVal.Value))
+                ElseIf sender.Name = LastUpdateButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='LastUpdate'"
                     Da.Fill(dt)
@@ -187,8 +197,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='LastUpdate'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", txtNewUpate.Text)
-                ElseIf sender.Name = btnPOSIP.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", LastUpdateVal.Text)
+                ElseIf sender.Name = POSIPButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='POSIP'"
                     Da.Fill(dt)
@@ -197,8 +207,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='POSIP'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", txtPOSIP.Text)
-                ElseIf sender.Name = btnWebCam.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", POSIPVal.Text)
+                ElseIf sender.Name = WebCamButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='WebCam'"
                     Da.Fill(dt)
@@ -207,8 +217,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='WebCam'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbWebCam.Checked))
-                ElseIf sender.Name = btnSMS.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(WebCamVal.Checked))
+                ElseIf sender.Name = SMSButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='SMS'"
                     Da.Fill(dt)
@@ -217,8 +227,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SMS'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbSMS.Checked))
-                ElseIf sender.Name = btnPOSEnabled.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(SMSVal.Checked))
+                ElseIf sender.Name = POSEnabledButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='POSEnabled'"
                     Da.Fill(dt)
@@ -227,8 +237,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='POSEnabled'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & cmbPOSEnabled.SelectedValue))
-                ElseIf sender.Name = btnDisplayType.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & POSEnabledVal.SelectedValue))
+                ElseIf sender.Name = DisplayTypeButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='DisplayType'"
                     Da.Fill(dt)
@@ -237,8 +247,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='DisplayType'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & cmbDisplayType.SelectedValue))
-                ElseIf sender.Name = btnPriceUnit.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & DisplayTypeVal.SelectedValue))
+                ElseIf sender.Name = PriceUnitButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='PriceUnit'"
                     Da.Fill(dt)
@@ -247,7 +257,7 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='PriceUnit'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & cmbPriceUnit.SelectedValue))
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & PriceUnitVal.SelectedValue))
                 ElseIf sender.Name = SelectedLanguageButton.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='SelectedLanguage'"
@@ -258,7 +268,7 @@ Partial Public Class ChangeAppset1
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SelectedLanguage'"
                     End If
                     Comm.Parameters.AddWithValue("@SettingValue", CStr("" & SelectedLanguageComboBox.SelectedValue))
-                ElseIf sender.Name = btnImage.Name Then
+                ElseIf sender.Name = ImageNecessaryButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='ImageNecessary'"
                     Da.Fill(dt)
@@ -267,9 +277,9 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='ImageNecessary'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbImage.Checked))
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(ImageNecessaryVal.Checked))
 
-                ElseIf sender.Name = btnPrintType.Name Then
+                ElseIf sender.Name = PrintTypeButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='PrintType'"
                     Da.Fill(dt)
@@ -278,8 +288,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='PrintType'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & cmbPrintType.SelectedValue))
-                ElseIf sender.Name = btnIsCardReader.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & PrintTypeVal.SelectedValue))
+                ElseIf sender.Name = PhoneButt.Name Then
                     Dim dt As New DataTable
                     ' The card-reader checkbox is stored under the key 'Phone'. Keys are written
                     ' exactly as spelled in these strings, and they are the only link to the
@@ -291,8 +301,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='Phone'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbIsCardReader.Checked))
-                ElseIf sender.Name = btnTestStatus.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(PhoneVal.Checked))
+                ElseIf sender.Name = TestStatusButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='TestStatus'"
                     Da.Fill(dt)
@@ -301,8 +311,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='TestStatus'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbTestStatus.Checked))
-                ElseIf sender.Name = btnIsFast.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(TestStatusVal.Checked))
+                ElseIf sender.Name = KioskPrintButt.Name Then
                     Dim dt As New DataTable
                     ' The btnIsFast checkbox is stored under 'KioskPrint', which is separate from
                     ' the 'FastPrint' key written by btnFastPrint.
@@ -313,8 +323,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='KioskPrint'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbIsFast.Checked))
-                ElseIf sender.Name = btnLangFlag.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(KioskPrintVal.Checked))
+                ElseIf sender.Name = LanguageButt.Name Then
                     Dim dt As New DataTable
                     ' btnLangFlag writes the Boolean key 'Language'. It is a different key from
                     ' 'SelectedLanguage', which holds the combo box selection.
@@ -325,8 +335,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='Language'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbLangFlag.Checked))
-                ElseIf sender.Name = btnBarcodeOrGoodId.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(LanguageVal.Checked))
+                ElseIf sender.Name = BarcodeOrGoodIDButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='BarcodeOrGoodID'"
                     Da.Fill(dt)
@@ -337,8 +347,8 @@ Partial Public Class ChangeAppset1
                     End If
                     ' This branch stores SelectedItem rather than SelectedValue, so the item
                     ' itself, converted to a string, is saved.
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & cmbBarcodeOrGoodId.SelectedItem))
-                ElseIf sender.Name = btnStoreID.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & BarcodeOrGoodIDVal.SelectedItem))
+                ElseIf sender.Name = StoreIDButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='StoreID'"
                     Da.Fill(dt)
@@ -347,8 +357,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='StoreID'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(txtStoreID.Value))
-                ElseIf sender.Name = btnMelliCode.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(StoreIDVal.Value))
+                ElseIf sender.Name = MelliCodeButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='MelliCode'"
                     Da.Fill(dt)
@@ -357,8 +367,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='MelliCode'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbMelliCode.Checked))
-                ElseIf sender.Name = btnBonEnabled.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(MelliCodeVal.Checked))
+                ElseIf sender.Name = BonEnabledButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='BonEnabled'"
                     Da.Fill(dt)
@@ -367,8 +377,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='BonEnabled'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbBonEnabled.Checked))
-                ElseIf sender.Name = btnCreditEnabled.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(BonEnabledVal.Checked))
+                ElseIf sender.Name = CreditEnabledButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='CreditEnabled'"
                     Da.Fill(dt)
@@ -377,8 +387,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='CreditEnabled'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbCreditEnabled.Checked))
-                ElseIf sender.Name = btnPartnerNames.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(CreditEnabledVal.Checked))
+                ElseIf sender.Name = PartnerComButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='PartnerName'"
                     Da.Fill(dt)
@@ -387,8 +397,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='PartnerName'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & cbxPartnerNames.SelectedItem))
-                ElseIf sender.Name = btnAmountChecking.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr("" & PartnerComVal.SelectedItem))
+                ElseIf sender.Name = AmountCheckingButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='AmountChecking'"
                     Da.Fill(dt)
@@ -397,8 +407,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='AmountChecking'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbAmountChecking.Checked))
-                ElseIf sender.Name = btnGettingGuestsNumber.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(AmountCheckingVal.Checked))
+                ElseIf sender.Name = GetGuestNumberButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='GetGuestNumber'"
                     Da.Fill(dt)
@@ -407,8 +417,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='GetGuestNumber'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbGettingGuestsNumber.Checked))
-                ElseIf sender.Name = btnGettingTableNumber.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(GetGuestNumberVal.Checked))
+                ElseIf sender.Name = GetTableNumberButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='GetTableNumber'"
                     Da.Fill(dt)
@@ -417,8 +427,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='GetTableNumber'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbGettingTableNumber.Checked))
-                ElseIf sender.Name = btnIsExhibitionMode.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(GetTableNumberVal.Checked))
+                ElseIf sender.Name = ExibitionModeButt.Name Then
                     Dim dt As New DataTable
                     ' The key is spelled 'ExibitionMode' here; the stored row uses this exact
                     ' spelling.
@@ -429,9 +439,9 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='ExibitionMode'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbIsExhibitionMode.Checked))
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(ExibitionModeVal.Checked))
 
-                ElseIf sender.Name = btnWeightMode.Name Then
+                ElseIf sender.Name = WeightModeButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='WeightMode'"
                     Da.Fill(dt)
@@ -443,8 +453,8 @@ Partial Public Class ChangeAppset1
                     ' The position in the list is stored, not the item text, e.g. the second item
                     ' is saved as "1". No selection is saved as "-1". Reordering the combo box
                     ' items changes what stored values mean.
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(cmbWeightMode.SelectedIndex))
-                ElseIf sender.Name = btnGetLog.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(WeightModeVal.SelectedIndex))
+                ElseIf sender.Name = GetLogButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='GetLog'"
                     Da.Fill(dt)
@@ -453,8 +463,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='GetLog'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbGetLog.Checked))
-                ElseIf sender.Name = btnPOSTest.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(GetLogVal.Checked))
+                ElseIf sender.Name = POSTestButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='POSTest'"
                     Da.Fill(dt)
@@ -463,8 +473,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='POSTest'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbPOSTest.Checked))
-                ElseIf sender.Name = btnTrail.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(POSTestVal.Checked))
+                ElseIf sender.Name = TrailButt.Name Then
                     Dim dt As New DataTable
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='TrailActive'"
                     Da.Fill(dt)
@@ -473,8 +483,8 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='TrailActive'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(chbTrail.Checked))
-                ElseIf sender.Name = btnNumVer.Name Then
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(TrailVal.Checked))
+                ElseIf sender.Name = NewVerificationButt.Name Then
                     Dim dt As New DataTable
                     ' btnNumVer writes the key 'NewVerification'.
                     Comm.CommandText = "SELECT * FROM Settings WHERE SettingName='NewVerification'"
@@ -484,7 +494,7 @@ Partial Public Class ChangeAppset1
                     Else
                         Comm.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='NewVerification'"
                     End If
-                    Comm.Parameters.AddWithValue("@SettingValue", CStr(cbNumVer.Checked))
+                    Comm.Parameters.AddWithValue("@SettingValue", CStr(NewVerificationVal.Checked))
                 End If
                 ' Runs the single INSERT or UPDATE that the matched branch left in CommandText.
                 Comm.ExecuteNonQuery()
@@ -494,11 +504,11 @@ Partial Public Class ChangeAppset1
             End Using
 
             ' The order matters: remove the encoded file, rebuild it from the edited .mdb at the
-            ' same path, then remove the decoded .mdb. If the build throws, FilePath is already
+            ' same path, then remove the decoded .mdb. If the build throws, SettingsFilePath is already
             ' gone and the .mdb is the only remaining copy.
-            DeleteOriginalFile(FilePath)
-            BuildTelsarexFormatFile(FilePath.Replace("Appett.ASI", "AppSett.mdb"), FilePath)
-            DeleteOriginalFile(FilePath.Replace("Appett.ASI", "AppSett.mdb"))
+            DeleteOriginalFile(SettingsFilePath)
+            BuildTelsarexFormatFile(SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), SettingsFilePath)
+            DeleteOriginalFile(SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
         Catch ex As Exception
             ' Any failure after Open, including in the file steps, lands here and shows the full

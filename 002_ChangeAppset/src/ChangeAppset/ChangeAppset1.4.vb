@@ -4,16 +4,20 @@ Namespace ChangeAppset
 Partial Public Class ChangeAppset1
     Inherits System.Windows.Forms.Form
 
+    Private Sub ChangeAppset1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        InitializeControls()
+    End Sub
+
     Private Sub InitializeControls()
         ' Each combo gets its own Build call instead of sharing one table. Controls bound to the
         ' same source on one form share the current row, so their selections would move together.
-        CBAccount.DataSource = BuildPictureTypeTable()
-        CBAccount.ValueMember = "ID"
-        CBAccount.DisplayMember = "Topic"
+        DisplayTypeVal.DataSource = BuildPictureTypeTable()
+        DisplayTypeVal.ValueMember = "ID"
+        DisplayTypeVal.DisplayMember = "Topic"
 
-        AccCode.DataSource = BuildPictureTypeTable()
-        AccCode.ValueMember = "ID"
-        AccCode.DisplayMember = "Topic"
+        LastDisplayTypeVal.DataSource = BuildPictureTypeTable()
+        LastDisplayTypeVal.ValueMember = "ID"
+        LastDisplayTypeVal.DisplayMember = "Topic"
 
         SelectedLanguageComboBox.DataSource = BuildLanguageTable()
         SelectedLanguageComboBox.ValueMember = "ID"
@@ -23,75 +27,59 @@ Partial Public Class ChangeAppset1
         LastSelectedLanguageComboBox.ValueMember = "ID"
         LastSelectedLanguageComboBox.DisplayMember = "Topic"
 
-        Vsl.DataSource = BuildCurrencyTable()
-        Vsl.ValueMember = "ID"
-        Vsl.DisplayMember = "Topic"
-        VslCode.DataSource = BuildCurrencyTable()
-        VslCode.ValueMember = "ID"
-        VslCode.DisplayMember = "Topic"
+        PriceUnitVal.DataSource = BuildCurrencyTable()
+        PriceUnitVal.ValueMember = "ID"
+        PriceUnitVal.DisplayMember = "Topic"
+        LastPriceUnitVal.DataSource = BuildCurrencyTable()
+        LastPriceUnitVal.ValueMember = "ID"
+        LastPriceUnitVal.DisplayMember = "Topic"
 
-        Dep.DataSource = BuildCategoryTable()
-        Dep.ValueMember = "ID"
-        Dep.DisplayMember = "Topic"
-        DepCode.DataSource = BuildCategoryTable()
-        DepCode.ValueMember = "ID"
-        DepCode.DisplayMember = "Topic"
-        DClient.DataSource = BuildVisibilityTable()
-        DClient.ValueMember = "ID"
-        DClient.DisplayMember = "Topic"
-        VisibilityComboBox1.DataSource = BuildVisibilityTable()
-        VisibilityComboBox1.ValueMember = "ID"
-        VisibilityComboBox1.DisplayMember = "Topic"
-        VisibilityComboBox2.DataSource = BuildVisibilityTable()
-        VisibilityComboBox2.ValueMember = "ID"
-        VisibilityComboBox2.DisplayMember = "Topic"
-        VisibilityComboBox3.DataSource = BuildVisibilityTable()
-        VisibilityComboBox3.ValueMember = "ID"
-        VisibilityComboBox3.DisplayMember = "Topic"
+        PrintTypeVal.DataSource = BuildCategoryTable()
+        PrintTypeVal.ValueMember = "ID"
+        PrintTypeVal.DisplayMember = "Topic"
+        LastPrintTypeVal.DataSource = BuildCategoryTable()
+        LastPrintTypeVal.ValueMember = "ID"
+        LastPrintTypeVal.DisplayMember = "Topic"
+        CashEnabledVal.DataSource = BuildVisibilityTable()
+        CashEnabledVal.ValueMember = "ID"
+        CashEnabledVal.DisplayMember = "Topic"
+        LastCashEnabledVal.DataSource = BuildVisibilityTable()
+        LastCashEnabledVal.ValueMember = "ID"
+        LastCashEnabledVal.DisplayMember = "Topic"
+        POSEnabledVal.DataSource = BuildVisibilityTable()
+        POSEnabledVal.ValueMember = "ID"
+        POSEnabledVal.DisplayMember = "Topic"
+        LastPOSEnabledVal.DataSource = BuildVisibilityTable()
+        LastPOSEnabledVal.ValueMember = "ID"
+        LastPOSEnabledVal.DisplayMember = "Topic"
 
 
         'Visit Login Form For Getting User Name And Password
         LoginForm.Close()
         LoginForm.ShowDialog()
-        dlgSettingsFile.Filter = "Setting Files|*.ASI"
-        dlgSettingsFile.RestoreDirectory = False
-        txtFilePath.Text = dlgSettingsFile.DefaultExt
+        OpenFileDialog2disk.Filter = "Setting Files|*.ASI"
+        OpenFileDialog2disk.RestoreDirectory = False
+        TextBox1.Text = OpenFileDialog2disk.DefaultExt
 
         ' Every control moves up 200 pixels and the form shrinks by the same amount, so anything
         ' in the top 200 pixels ends up outside the form. Both numbers must stay equal.
-        If LoginForm.txtFilePath.Text = "supportuser" Then
+        If LoginForm.PasswordTextBox.Text = "supportuser" Then
             For Each ctrl As Control In Controls
                 ctrl.Location = New Point(ctrl.Location.X, ctrl.Location.Y - 200)
             Next
             Me.Size = New Size(Me.Size.Width, Me.Size.Height - 200)
         End If
 
-        ' Restricted logins lose these panels, but their controls remain on the form.
-        If theLoginRoll = LoginRoll.SEP Then
-            grbAccountSetting.Visible = False
-            grbDeleteDataSetting.Visible = False
-            grbChangeAccount.Visible = False
-            grbChangeVaslehDaryafeKonandeh.Visible = False
-            grbChangeVaslehTahvildarande.Visible = False
-            GroupBox9.Visible = False
-            grbVaslePardakhtKonandeh.Visible = False
-            GroupBox11.Visible = False
-            GroupBox1.Visible = False
-            grbDeliveryTime.Visible = False
-            grbCancelationTime.Visible = False
-            grbVaslehDaryafeKonandeh.Visible = False
-            GroupBox13.Visible = False
-        End If
 
 
     End Sub
-    Private Sub ConvertToMdbClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConvertToMdbClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangetomdbButt.Click
         ' The target path differs from the source only when SettingsFilePath contains
         ' "Appett.ASI". Replace leaves any other path unchanged.
         ReverseFile(SettingsFilePath, SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
         MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "تبدیل")
     End Sub
-    Private Sub ConvertAndDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConvertAndDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangetoASIButt.Click
         ' The .ASI is deleted before the rebuild, and the .mdb only after it. If no .mdb exists,
         ' the rebuild does nothing and no .ASI remains.
         DeleteOriginalFile(SettingsFilePath)
@@ -99,86 +87,41 @@ Partial Public Class ChangeAppset1
         DeleteOriginalFile(SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
         MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "تبدیل")
     End Sub
-    'Revers File For Handy users
-    Public Sub ReverseFile(ByVal convertedFileAddress As String, ByVal originalFileAddress As String)
-        If (FileIO.FileSystem.FileExists(convertedFileAddress)) Then
-            Try
-                Dim fileImage As FileStream = New FileStream(convertedFileAddress, FileMode.Open)
-                Dim originalFile As FileStream = New FileStream(originalFileAddress, FileMode.Create)
-                Dim Content(fileImage.Length - 1) As Byte
-                fileImage.Read(Content, 0, fileImage.Length)
-                fileImage.Close()
-                ' This skips the first byte and the last byte, undoing BuildTelsarexFormatFile.
-                ' For example, 102 bytes in gives 100 bytes out. An input shorter than two bytes
-                ' makes Write throw, and the catch below shows the error.
-                originalFile.Write(Content, 1, Content.Length - 2)
-                originalFile.Flush()
-                originalFile.Close()
-
-            Catch ex As Exception
-                MsgBox(ex.ToString())
-            End Try
-        End If
-    End Sub
-    'Delete Convert file For Handy User
-    Public Sub DeleteOriginalFile(ByVal FileAddress As String)
-        If FileIO.FileSystem.FileExists(FileAddress) Then
-            FileIO.FileSystem.DeleteFile(FileAddress)
-        End If
-    End Sub
-    ' Build encoded settings file
-    Public Sub BuildTelsarexFormatFile(ByVal originalFileAddress As String, ByVal ConvertedFileName As String)
-        If FileIO.FileSystem.FileExists(originalFileAddress) Then
-            Dim originalFile As FileStream = New FileStream(originalFileAddress, FileMode.Open)
-            Dim convertedFile As FileStream = New FileStream(ConvertedFileName, FileMode.Create)
-
-            ' The output is the input plus two bytes. Data is read in at index 1, so only
-            ' Content(0) precedes it and the last slot stays zero. For example, a 100-byte .mdb
-            ' gives a 102-byte .ASI. ReverseFile strips exactly one byte from each end, so the two
-            ' methods must change together.
-            Dim Content(originalFile.Length + 1) As Byte
-            Content(0) = &H47
-            Content(1) = &H55
-            originalFile.Read(Content, 1, originalFile.Length)
-            originalFile.Close()
-            convertedFile.Write(Content, 0, Content.Length)
-            convertedFile.Flush()
-            convertedFile.Close()
-        End If
-    End Sub
     ''' <summary>
     ''' Pressing Enter saves the current field through SaveSettings, passing the matching button as
     ''' sender, then moves to the next field. Fields are matched by Name.
     ''' </summary>
-    Private Sub MoveFocusOnEnter(ByVal sender As TextBox, ByVal e As KeyEventArgs)
+    Private Sub MoveFocusOnEnter(ByVal sender As TextBox, ByVal e As KeyEventArgs) Handles SQLServerUsernameText.KeyDown, SQLServerPasswordText.KeyDown, SQLServerComputerNameText.KeyDown, _
+        SQLServerInstanceNameText.KeyDown, DataBaseNameText.KeyDown, PrinterIPVal.KeyDown, _
+        PrinterNameVal.KeyDown, LastUpdateVal.KeyDown, POSIPVal.KeyDown
         If e.KeyCode = Keys.Enter Then
-            If sender.Name = txtName.Name Then
-                SaveSettings(Me.btnChangeMojazy, Nothing)
-                pgrAccountSettingMojazy.Focus()
-            ElseIf sender.Name = pgrAccountSettingMojazy.Name Then
-                SaveSettings(Me.btnChangePass, Nothing)
-                SqlComputerNameBox.Focus()
-            ElseIf sender.Name = SqlComputerNameBox.Name Then
-                SaveSettings(Me.btnChangeNameDB, Nothing)
-                SqlInstanceNameBox.Focus()
-            ElseIf sender.Name = SqlInstanceNameBox.Name Then
-                SaveSettings(Me.btnServerName, Nothing)
-                DatabaseNameBox.Focus()
-            ElseIf sender.Name = DatabaseNameBox.Name Then
-                SaveSettings(Me.btnChangeCodeChangeClientSetting, Nothing)
-                txtClientSetting.Focus()
-            ElseIf sender.Name = txtNumberOfPrinter.Name Then
-                SaveSettings(Me.btnChangeNoPrinter, Nothing)
-                txtTipePrinter.Focus()
-            ElseIf sender.Name = txtTipePrinter.Name Then
-                SaveSettings(Me.btnChangeTipePrinter, Nothing)
-                Dep.Focus()
-            ElseIf sender.Name = txtTogSave.Name Then
-                SaveSettings(Me.btnChangeTogSavePrevInvoice, Nothing)
-                txtTozihat.Focus()
-            ElseIf sender.Name = txtTozihat.Name Then
-                SaveSettings(Me.btnChangetozihat, Nothing)
-                CBAccount.Focus()
+            If sender.Name = SQLServerUsernameText.Name Then
+                SaveSettings(Me.UserButt, Nothing)
+                SQLServerPasswordText.Focus()
+            ElseIf sender.Name = SQLServerPasswordText.Name Then
+                SaveSettings(Me.PassButt, Nothing)
+                SQLServerComputerNameText.Focus()
+            ElseIf sender.Name = SQLServerComputerNameText.Name Then
+                SaveSettings(Me.SQLServerComputerName, Nothing)
+                SQLServerInstanceNameText.Focus()
+            ElseIf sender.Name = SQLServerInstanceNameText.Name Then
+                SaveSettings(Me.SQLServerInstanceName, Nothing)
+                DataBaseNameText.Focus()
+            ElseIf sender.Name = DataBaseNameText.Name Then
+                SaveSettings(Me.DataBaseName, Nothing)
+                KioskPrintVal.Focus()
+            ElseIf sender.Name = PrinterIPVal.Name Then
+                SaveSettings(Me.PrinterIPButt, Nothing)
+                PrinterNameVal.Focus()
+            ElseIf sender.Name = PrinterNameVal.Name Then
+                SaveSettings(Me.PrinterNameButt, Nothing)
+                PrintTypeVal.Focus()
+            ElseIf sender.Name = LastUpdateVal.Name Then
+                SaveSettings(Me.LastUpdateButt, Nothing)
+                POSIPVal.Focus()
+            ElseIf sender.Name = POSIPVal.Name Then
+                SaveSettings(Me.POSIPButt, Nothing)
+                DisplayTypeVal.Focus()
             End If
         End If
     End Sub
@@ -220,9 +163,9 @@ Partial Public Class ChangeAppset1
         End Try
 
     End Sub
-    Private Sub RunSqlScriptsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunSqlScriptsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExecuteButt.Click
         ' Nothing runs while this box is empty, and no message is shown.
-        If (txtPass.Text <> "") Then
+        If (LastSQLServerUsernameText.Text <> "") Then
             Dim applicationPath As String = Application.StartupPath
             ' Scripts run in this array order. Options that are not checked leave an empty name,
             ' and the loop skips it.
@@ -242,13 +185,13 @@ Partial Public Class ChangeAppset1
 
                     ' Gives "server\instance". For example, "PC1" and "\SQLEXPRESS" give
                     ' "PC1\SQLEXPRESS", because backslashes are removed from the instance text.
-                    strConn.DataSource = txtServerName.Text & "\" & txtNameDB.Text.Replace("\", "")
-                    strConn.InitialCatalog = txtMojazy.Text
-                    strConn.UserID = txtPass.Text
-                    strConn.Password = txtPasswordChangeClientSetting.Text
+                    strConn.DataSource = LastSQLServerComputerNameText.Text & "\" & LastSQLServerInstanceNameText.Text.Replace("\", "")
+                    strConn.InitialCatalog = LastDataBaseNameText.Text
+                    strConn.UserID = LastSQLServerUsernameText.Text
+                    strConn.Password = LastSQLServerPasswordText.Text
                     ' Every occurrence of DBNiku in the script is replaced with the name in
-                    ' txtMojazy.
-                    ExecuteBatchScripts(strConn, rStrmReader.ReadToEnd.Replace("DBNiku", txtMojazy.Text))
+                    ' LastDataBaseNameText.
+                    ExecuteBatchScripts(strConn, rStrmReader.ReadToEnd.Replace("DBNiku", LastDataBaseNameText.Text))
                     rStrmReader.Close()
 
                 End If
@@ -304,7 +247,7 @@ Partial Public Class ChangeAppset1
         Next
         Return RetStrArray
     End Function
-    Private Sub RestoreDatabaseClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RestoreDatabaseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateDBButt.Click
         Try
             dlgRestoreFile.Filter = "Script Files(*.sql)|*.sql|Backup Files (*.bak)|*.bak"
             If dlgRestoreFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -314,10 +257,10 @@ Partial Public Class ChangeAppset1
 
                     Dim strConn As New System.Data.SqlClient.SqlConnectionStringBuilder
 
-                    strConn.DataSource = txtServerName.Text & "\" & txtNameDB.Text.Replace("\", "")
-                    strConn.InitialCatalog = txtMojazy.Text
-                    strConn.UserID = txtPass.Text
-                    strConn.Password = txtPasswordChangeClientSetting.Text
+                    strConn.DataSource = LastSQLServerComputerNameText.Text & "\" & LastSQLServerInstanceNameText.Text.Replace("\", "")
+                    strConn.InitialCatalog = LastDataBaseNameText.Text
+                    strConn.UserID = LastSQLServerUsernameText.Text
+                    strConn.Password = LastSQLServerPasswordText.Text
                     If TestServerConnection(strConn) Then
                         Dim dlg As New FolderBrowserDialog
                         ' The folder dialog is shown only when the catalog does not exist yet.
@@ -336,7 +279,7 @@ Partial Public Class ChangeAppset1
                             RestoreDatabase(fileName, strConn, dlg.SelectedPath)
                         ElseIf IO.Path.GetExtension(dlgRestoreFile.FileName).TrimStart("."c) = "sql" Then
                             Dim rStrmReader As New IO.StreamReader(fileName)
-                            ExecuteBatchScripts(strConn, rStrmReader.ReadToEnd.Replace("DBNiku", txtMojazy.Text))
+                            ExecuteBatchScripts(strConn, rStrmReader.ReadToEnd.Replace("DBNiku", LastDataBaseNameText.Text))
 
                         End If
                     Else

@@ -9,6 +9,9 @@ Partial Public Class ChangeAppset1
 
     Private _connectionString As String
     Private _formLoaded As Boolean
+    Private SettingsFilePath As String
+    Private OpenFileDialog2disk As New OpenFileDialog
+    Private dlgRestoreFile As New OpenFileDialog
 
     Friend WithEvents StoreCheckBox As CheckBox
     Friend WithEvents FinanceCheckBox As CheckBox
@@ -94,12 +97,12 @@ Partial Public Class ChangeAppset1
 
             End Try
             Dim str As String = "USE master; alter database " + quotedCatalog + " set offline with rollback immediate alter database " + quotedCatalog + " set online RESTORE DATABASE " + quotedCatalog + " FROM DISK = N'" + Replace(source, "'", "''") + "' WITH MOVE '" + conString.InitialCatalog.Replace("'", "''") + "' TO 'C:\Program Files\Microsoft SQL Server\MSSQL10_50.SQLEXPRESS\MSSQL\DATA\dbForSocialMigration.mdf', Move 'dbname_log' TO 'C:\Program Files\Microsoft SQL Server\MSSQL10_50.SQLEXPRESS\MSSQL\DATA\dbForSocialMigration_log.mdf'"
-            rcmd.CommandText = str + " REPLACE;"
+            rcmd.CommandText = str + ", REPLACE;"
             Try
                 rcmd.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox("RestoreDatabase" + ex.ToString)
-                str += " REPLACE;"
+                str += ", REPLACE;"
                 rcmd.CommandText = str
                 rcmd.ExecuteNonQuery()
             End Try
@@ -141,7 +144,12 @@ Partial Public Class ChangeAppset1
         di.SetAccessControl(sc)
     End Sub
 
-    Private Sub OnPageCheckChanged(sender As CheckBox, e As System.EventArgs) Handles CbsmsCheckBox.CheckedChanged
+    Private Sub OnPageCheckChanged(sender As CheckBox, e As System.EventArgs) Handles FinanceCheckBox.CheckedChanged, StoreCheckBox.CheckedChanged, KioskCheckBox.CheckedChanged, _
+        GiftCheckBox.CheckedChanged, PackageCheckBox.CheckedChanged, PackingCheckBox.CheckedChanged, _
+        ScoopCheckBox.CheckedChanged, IngredientCheckBox.CheckedChanged, BespokenCheckBox.CheckedChanged, _
+        TabletCheckBox.CheckedChanged, GoodCheckBox.CheckedChanged, OrderingCheckBox.CheckedChanged, _
+        PayrollCheckBox.CheckedChanged, CourierCheckBox.CheckedChanged, SaloonCheckBox.CheckedChanged, _
+        CbsmsCheckBox.CheckedChanged
         Try
             If Not _formLoaded Then Exit Sub
             Dim i As Integer = -sender.Checked
@@ -240,7 +248,7 @@ Partial Public Class ChangeAppset1
         End Try
     End Sub
 
-    Private Sub UpdateStartValue(sender As Object, e As EventArgs)
+    Private Sub UpdateStartValue(sender As Object, e As EventArgs) Handles SetStartValButt.Click
         Try
             Dim Today As String = ""
             Using SqlConnection As New SqlConnection(_connectionString)

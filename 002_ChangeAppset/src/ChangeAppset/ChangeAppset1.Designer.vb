@@ -2,6 +2,10 @@ Namespace ChangeAppset
 Partial Class ChangeAppset1
     Inherits System.Windows.Forms.Form
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
@@ -1358,7 +1362,7 @@ Partial Class ChangeAppset1
         '
         Me.LastExibitionModeVal.AutoSize = True
         Me.LastExibitionModeVal.Enabled = False
-        Me.LastExibitionModeVal.Location = New System.Drawing.Point(93, 909)
+        Me.LastExibitionModeVal.Location = New System.Drawing.Point(93, 1005)
         Me.LastExibitionModeVal.Name = "LastExibitionModeVal"
         Me.LastExibitionModeVal.Size = New System.Drawing.Size(15, 14)
         Me.LastExibitionModeVal.TabIndex = 165
@@ -1368,7 +1372,7 @@ Partial Class ChangeAppset1
         'ExibitionModeVal
         '
         Me.ExibitionModeVal.AutoSize = True
-        Me.ExibitionModeVal.Location = New System.Drawing.Point(290, 909)
+        Me.ExibitionModeVal.Location = New System.Drawing.Point(290, 1005)
         Me.ExibitionModeVal.Name = "ExibitionModeVal"
         Me.ExibitionModeVal.Size = New System.Drawing.Size(15, 14)
         Me.ExibitionModeVal.TabIndex = 163
@@ -1376,7 +1380,7 @@ Partial Class ChangeAppset1
         '
         'ExibitionModeButt
         '
-        Me.ExibitionModeButt.Location = New System.Drawing.Point(397, 904)
+        Me.ExibitionModeButt.Location = New System.Drawing.Point(397, 1000)
         Me.ExibitionModeButt.Name = "ExibitionModeButt"
         Me.ExibitionModeButt.Size = New System.Drawing.Size(111, 23)
         Me.ExibitionModeButt.TabIndex = 164
@@ -1896,5 +1900,142 @@ Partial Class ChangeAppset1
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents PassButt As System.Windows.Forms.Button
+    Friend WithEvents SQLServerComputerName As System.Windows.Forms.Button
+    Friend WithEvents SQLServerInstanceName As System.Windows.Forms.Button
+    Friend WithEvents SmillingPortButt As System.Windows.Forms.Button
+    Friend WithEvents BoardPortButt As System.Windows.Forms.Button
+    Friend WithEvents BrowsButt As System.Windows.Forms.Button
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents SQLServerUsernameText As System.Windows.Forms.TextBox
+    Friend WithEvents SQLServerPasswordText As System.Windows.Forms.TextBox
+    Friend WithEvents SQLServerComputerNameText As System.Windows.Forms.TextBox
+    Friend WithEvents SQLServerInstanceNameText As System.Windows.Forms.TextBox
+    Friend WithEvents SmilingPortVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents BoardPortVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ChangetomdbButt As System.Windows.Forms.Button
+    Friend WithEvents ChangetoASIButt As System.Windows.Forms.Button
+    Friend WithEvents LastBoardPortVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LastSmilingPortVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LastSQLServerInstanceNameText As System.Windows.Forms.TextBox
+    Friend WithEvents LastSQLServerComputerNameText As System.Windows.Forms.TextBox
+    Friend WithEvents LastSQLServerPasswordText As System.Windows.Forms.TextBox
+    Friend WithEvents LastSQLServerUsernameText As System.Windows.Forms.TextBox
+    Friend WithEvents LastDataBaseNameText As System.Windows.Forms.TextBox
+    Friend WithEvents DataBaseNameText As System.Windows.Forms.TextBox
+    Friend WithEvents DataBaseName As System.Windows.Forms.Button
+    Friend WithEvents CashEnabledButt As System.Windows.Forms.Button
+    Friend WithEvents LastStandByTimeIntervalVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents StandByTimeIntervalVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents StandByTimeIntervalButt As System.Windows.Forms.Button
+    Friend WithEvents PrinterIPButt As System.Windows.Forms.Button
+    Friend WithEvents LastPrinterIPVal As System.Windows.Forms.TextBox
+    Friend WithEvents PrinterIPVal As System.Windows.Forms.TextBox
+    Friend WithEvents LastSecurityLevelVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents SecurityLevelVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents SecurityLevel As System.Windows.Forms.Button
+    Friend WithEvents LastPrinterNameVal As System.Windows.Forms.TextBox
+    Friend WithEvents PrinterNameVal As System.Windows.Forms.TextBox
+    Friend WithEvents PrinterNameButt As System.Windows.Forms.Button
+    Friend WithEvents ElsePrintButt As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents SetStartValButt As System.Windows.Forms.Button
+    Friend WithEvents CreateDBButt As System.Windows.Forms.Button
+    Friend WithEvents ExecuteButt As System.Windows.Forms.Button
+    Friend WithEvents UserButt As System.Windows.Forms.Button
+    Friend WithEvents FastPrint As System.Windows.Forms.Button
+    Friend WithEvents LastLastUpdateVal As System.Windows.Forms.TextBox
+    Friend WithEvents LastUpdateVal As System.Windows.Forms.TextBox
+    Friend WithEvents LastUpdateButt As System.Windows.Forms.Button
+    Friend WithEvents Touch As System.Windows.Forms.Button
+    Friend WithEvents LastPOSIPVal As System.Windows.Forms.TextBox
+    Friend WithEvents POSIPVal As System.Windows.Forms.TextBox
+    Friend WithEvents POSIPButt As System.Windows.Forms.Button
+    Friend WithEvents WebCamVal As System.Windows.Forms.CheckBox
+    Friend WithEvents WebCamButt As System.Windows.Forms.Button
+    Friend WithEvents LastWebCamVal As System.Windows.Forms.CheckBox
+    Friend WithEvents LastSMSVal As System.Windows.Forms.CheckBox
+    Friend WithEvents SMSButt As System.Windows.Forms.Button
+    Friend WithEvents SMSVal As System.Windows.Forms.CheckBox
+    Friend WithEvents LastTouchVal As System.Windows.Forms.CheckBox
+    Friend WithEvents TouchVal As System.Windows.Forms.CheckBox
+    Friend WithEvents LastFastPrintVal As System.Windows.Forms.CheckBox
+    Friend WithEvents FastPrintVal As System.Windows.Forms.CheckBox
+    Friend WithEvents POSEnabledButt As System.Windows.Forms.Button
+    Friend WithEvents DisplayTypeButt As System.Windows.Forms.Button
+    Friend WithEvents DisplayTypeVal As System.Windows.Forms.ComboBox
+    Friend WithEvents LastDisplayTypeVal As System.Windows.Forms.ComboBox
+    Friend WithEvents LastElsePrintVal As System.Windows.Forms.CheckBox
+    Friend WithEvents ElsePrintVal As System.Windows.Forms.CheckBox
+    Friend WithEvents LastPriceUnitVal As System.Windows.Forms.ComboBox
+    Friend WithEvents PriceUnitVal As System.Windows.Forms.ComboBox
+    Friend WithEvents PriceUnitButt As System.Windows.Forms.Button
+    Friend WithEvents LastImageNecessaryVal As System.Windows.Forms.CheckBox
+    Friend WithEvents ImageNecessaryButt As System.Windows.Forms.Button
+    Friend WithEvents ImageNecessaryVal As System.Windows.Forms.CheckBox
+    Friend WithEvents LastPrintTypeVal As System.Windows.Forms.ComboBox
+    Friend WithEvents PrintTypeVal As System.Windows.Forms.ComboBox
+    Friend WithEvents PrintTypeButt As System.Windows.Forms.Button
+    Friend WithEvents LastPhoneVal As System.Windows.Forms.CheckBox
+    Friend WithEvents PhoneVal As System.Windows.Forms.CheckBox
+    Friend WithEvents PhoneButt As System.Windows.Forms.Button
+    Friend WithEvents LastTestStatusVal As System.Windows.Forms.CheckBox
+    Friend WithEvents TestStatusVal As System.Windows.Forms.CheckBox
+    Friend WithEvents TestStatusButt As System.Windows.Forms.Button
+    Friend WithEvents LastKioskPrintVal As System.Windows.Forms.CheckBox
+    Friend WithEvents KioskPrintVal As System.Windows.Forms.CheckBox
+    Friend WithEvents KioskPrintButt As System.Windows.Forms.Button
+    Friend WithEvents LanguageButt As System.Windows.Forms.Button
+    Friend WithEvents LastLanguageVal As System.Windows.Forms.CheckBox
+    Friend WithEvents LanguageVal As System.Windows.Forms.CheckBox
+    Friend WithEvents LastBarcodeOrGoodIDVal As System.Windows.Forms.ComboBox
+    Friend WithEvents BarcodeOrGoodIDVal As System.Windows.Forms.ComboBox
+    Friend WithEvents BarcodeOrGoodIDButt As System.Windows.Forms.Button
+    Friend WithEvents LastStoreIDVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents StoreIDVal As System.Windows.Forms.NumericUpDown
+    Friend WithEvents StoreIDButt As System.Windows.Forms.Button
+    Friend WithEvents LastMelliCodeVal As System.Windows.Forms.CheckBox
+    Friend WithEvents MelliCodeVal As System.Windows.Forms.CheckBox
+    Friend WithEvents MelliCodeButt As System.Windows.Forms.Button
+    Friend WithEvents LastBonEnabledVal As System.Windows.Forms.CheckBox
+    Friend WithEvents BonEnabledVal As System.Windows.Forms.CheckBox
+    Friend WithEvents BonEnabledButt As System.Windows.Forms.Button
+    Friend WithEvents LastCreditEnabledVal As System.Windows.Forms.CheckBox
+    Friend WithEvents CreditEnabledVal As System.Windows.Forms.CheckBox
+    Friend WithEvents CreditEnabledButt As System.Windows.Forms.Button
+    Friend WithEvents PartnerComButt As System.Windows.Forms.Button
+    Friend WithEvents LastAmountCheckingVal As System.Windows.Forms.CheckBox
+    Friend WithEvents AmountCheckingVal As System.Windows.Forms.CheckBox
+    Friend WithEvents AmountCheckingButt As System.Windows.Forms.Button
+    Friend WithEvents LastGetGuestNumberVal As System.Windows.Forms.CheckBox
+    Friend WithEvents GetGuestNumberVal As System.Windows.Forms.CheckBox
+    Friend WithEvents GetGuestNumberButt As System.Windows.Forms.Button
+    Friend WithEvents LastExibitionModeVal As System.Windows.Forms.CheckBox
+    Friend WithEvents ExibitionModeVal As System.Windows.Forms.CheckBox
+    Friend WithEvents ExibitionModeButt As System.Windows.Forms.Button
+    Friend WithEvents LastWeightModeVal As System.Windows.Forms.ComboBox
+    Friend WithEvents WeightModeVal As System.Windows.Forms.ComboBox
+    Friend WithEvents WeightModeButt As System.Windows.Forms.Button
+    Friend WithEvents LastCashEnabledVal As System.Windows.Forms.ComboBox
+    Friend WithEvents CashEnabledVal As System.Windows.Forms.ComboBox
+    Friend WithEvents LastPOSEnabledVal As System.Windows.Forms.ComboBox
+    Friend WithEvents POSEnabledVal As System.Windows.Forms.ComboBox
+    Friend WithEvents LastGetTableNumberVal As System.Windows.Forms.CheckBox
+    Friend WithEvents GetTableNumberVal As System.Windows.Forms.CheckBox
+    Friend WithEvents GetTableNumberButt As System.Windows.Forms.Button
+    Friend WithEvents LastPartnerComVal As System.Windows.Forms.ComboBox
+    Friend WithEvents PartnerComVal As System.Windows.Forms.ComboBox
+    Friend WithEvents LastGetLogVal As System.Windows.Forms.CheckBox
+    Friend WithEvents GetLogVal As System.Windows.Forms.CheckBox
+    Friend WithEvents GetLogButt As System.Windows.Forms.Button
+    Friend WithEvents LastPOSTestVal As System.Windows.Forms.CheckBox
+    Friend WithEvents POSTestVal As System.Windows.Forms.CheckBox
+    Friend WithEvents POSTestButt As System.Windows.Forms.Button
+    Friend WithEvents LastTrailVal As System.Windows.Forms.CheckBox
+    Friend WithEvents TrailVal As System.Windows.Forms.CheckBox
+    Friend WithEvents TrailButt As System.Windows.Forms.Button
+    Friend WithEvents LastNewVerificationVal As System.Windows.Forms.CheckBox
+    Friend WithEvents NewVerificationVal As System.Windows.Forms.CheckBox
+    Friend WithEvents NewVerificationButt As System.Windows.Forms.Button
 End Class
 End Namespace

@@ -10,19 +10,19 @@ Public Class LoginFOrm
         ElseIf PasswordTextBox.Text = "<ADMIN_PASSWORD>" Then
             SessionState.theLoginRoll = ChangeAppset1.LoginRoll.Admin
             ContinueIsAllowed = True
-            MainWindow.AdminMenuItem.Checked = True
+            ChangeAppset.AdminMenuItem.Checked = True
             Me.Close()
         ElseIf PasswordTextBox.Text = "<SEP_PASSWORD>" Then
             SessionState.theLoginRoll = ChangeAppset1.LoginRoll.SEP
             ContinueIsAllowed = True
-            MainWindow.AdminMenuItem.Checked = True
+            ChangeAppset.AdminMenuItem.Checked = True
             Me.Close()
         ElseIf PasswordTextBox.Text = "<SETTINGS_PASSWORD>" Then
-            MainWindow.AdminMenuItem.Visible = False
-            MainWindow.ToolsMenuItem.Visible = False
-            MainWindow.SepMenuItem.Checked = True
-            MainWindow.ImageOpenFileDialog.Filter = "Setting Files|*.ASI"
-            MainWindow.Button7_Click()
+            ChangeAppset.AdminMenuItem.Visible = False
+            ChangeAppset.ToolsMenuItem.Visible = False
+            ChangeAppset.SepMenuItem.Checked = True
+            ChangeAppset.ImageOpenFileDialog.Filter = "Setting Files|*.ASI"
+            ChangeAppset.Button7_Click()
             ContinueIsAllowed = True
             Me.Close()
         Else

@@ -18,7 +18,7 @@ Namespace My
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
     Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
-        If Global.App.Support.MainApp.AppSettingsHost.SaveMySettingsOnExit Then
+        If My.Application.SaveMySettingsOnExit Then
             Global.App.Support.SettingsModule.Settings.Save()
         End If
     End Sub
@@ -32,7 +32,7 @@ Namespace My
                If Not addedHandler Then
                     SyncLock addedHandlerLockObject
                         If Not addedHandler Then
-                            AddHandler Global.App.Support.MainApp.AppSettingsHost.Shutdown, AddressOf AutoSaveSettings
+                            AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
                             addedHandler = True
                         End If
                     End SyncLock

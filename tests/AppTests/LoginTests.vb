@@ -4,75 +4,16 @@
 ''' </summary>
 Public Class LoginTests
 
-    Private Class Driver
-        Public ReadOnly Messages As New List(Of String)
-        Public ReadOnly Dialogs As New List(Of String)
-        Private ReadOnly _passwords As Queue(Of String)
-        Private WithEvents _timer As New System.Windows.Forms.Timer With {.Interval = 50}
-        Private _typing As Boolean
-
-        Sub New(passwords As String())
-            _passwords = New Queue(Of String)(passwords)
-            _timer.Start()
-        End Sub
-
-        Sub [Stop]()
-            _timer.Dispose()
-        End Sub
-
-        Private Sub OnTick(sender As Object, e As EventArgs) Handles _timer.Tick
-            Dim open = Application.OpenForms.Cast(Of Form).ToList()
-            For Each f In open
-                Dim t = f.GetType()
-                If t.Name = "MessageBoxForm" Then
-                    Messages.Add(t.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                    f.Close()
-                    Return
-                ElseIf t.Name = "DialogForm" Then
-                    Dialogs.Add(f.Text)
-                    f.Close()
-                    Return
-                End If
-            Next
-            Dim login = open.OfType(Of LoginFOrm).FirstOrDefault(Function(f) f.Visible)
-            If login IsNot Nothing AndAlso Not _typing AndAlso _passwords.Count > 0 Then
-                _typing = True
-                login.PasswordTextBox.Text = _passwords.Dequeue()
-                ' Clicked after this Tick returns: Mono does not tick a timer again while its Tick runs.
-                login.BeginInvoke(Sub()
-                                      login.LoginButton.PerformClick()
-                                      _typing = False
-                                  End Sub)
-            End If
-        End Sub
-    End Class
-
-    ' Default form instances belong to the thread that uses them, so each test gets a fresh set.
-    Private Shared Sub OnUiThread(body As Action)
-        Dim failure As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    failure = ex
-                                End Try
-                            End Sub) With {.IsBackground = True}
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Assert.True(t.Join(60000), "UI thread did not finish")
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
-    End Sub
-
     ' Starts the main form, logging in with the given passwords in turn; returns what was answered.
-    Private Shared Function ShowMain(ParamArray passwords As String()) As Driver
-        Dim d As New Driver(passwords)
+    Private Shared Function ShowMain(ParamArray passwords As String()) As FormDriver
+        Dim d As New FormDriver(passwords)
         Global.My.MyProject.Forms.ChangeAppset.Show()
         Return d
     End Function
 
     <Fact>
     Sub EmptyPasswordAsksForOne()
-        OnUiThread(Sub()
+        FormDriver.OnUiThread(Sub()
                        Dim d = ShowMain("", "<ADMIN_PASSWORD>")
                        d.Stop()
                        Assert.Equal({"Please Enter Your Password."}, d.Messages)
@@ -82,7 +23,7 @@ Public Class LoginTests
 
     <Fact>
     Sub WrongPasswordIsRefused()
-        OnUiThread(Sub()
+        FormDriver.OnUiThread(Sub()
                        Dim d = ShowMain("guess", "<ADMIN_PASSWORD>")
                        d.Stop()
                        Assert.Equal({"Your Password is incorrect!"}, d.Messages)
@@ -92,7 +33,7 @@ Public Class LoginTests
 
     <Fact>
     Sub AdminPasswordChecksAdmin()
-        OnUiThread(Sub()
+        FormDriver.OnUiThread(Sub()
                        Dim d = ShowMain("<ADMIN_PASSWORD>")
                        d.Stop()
                        Dim main = Global.My.MyProject.Forms.ChangeAppset
@@ -106,7 +47,7 @@ Public Class LoginTests
 
     <Fact>
     Sub SettingsPasswordHidesMenusAndAsksForTheFile()
-        OnUiThread(Sub()
+        FormDriver.OnUiThread(Sub()
                        Dim d = ShowMain("<SETTINGS_PASSWORD>")
                        d.Stop()
                        Dim main = Global.My.MyProject.Forms.ChangeAppset
@@ -121,7 +62,7 @@ Public Class LoginTests
 
     <Fact>
     Sub AdminMenuOpensAdminFormWithBoundLists()
-        OnUiThread(Sub()
+        FormDriver.OnUiThread(Sub()
                        Dim d = ShowMain("<ADMIN_PASSWORD>", "<ADMIN_PASSWORD>")
                        Dim main = Global.My.MyProject.Forms.ChangeAppset
                        main.AdminMenuItem.PerformClick()

@@ -89,9 +89,11 @@ Partial Public Class ChangeAppset1
 
                         If dr1(1) = "NaghdEnabled" Then
                             ' The stored value may be either a list value or a Boolean. If
-                            ' assigning it directly throws, it is read as a Boolean instead.
+                            ' converting it to a list value throws, it is read as a Boolean instead.
+                            ' The list values are Integer IDs and the stored text is converted to
+                            ' one, as .NET's lookup does; Mono's SelectedValue matches no text.
                             Try
-                                LastCashEnabledVal.SelectedValue = dr1(0)
+                                LastCashEnabledVal.SelectedValue = CInt(dr1(0))
                             Catch ex As Exception
                                 ' True maps to 3 and False maps to 0.
                                 If dr1(0) Then
@@ -104,7 +106,7 @@ Partial Public Class ChangeAppset1
 
                         If dr1(1) = "POSEnabled" Then
                             Try
-                                LastPOSEnabledVal.SelectedValue = dr1(0)
+                                LastPOSEnabledVal.SelectedValue = CInt(dr1(0))
                             Catch ex As Exception
                                 ' This uses the same Boolean fallback as NaghdEnabled: True maps
                                 ' to 3 and False maps to 0.
@@ -147,20 +149,20 @@ Partial Public Class ChangeAppset1
                             LastSMSVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "DisplayType" Then
-                            LastDisplayTypeVal.SelectedValue = dr1(0)
+                            LastDisplayTypeVal.SelectedValue = CInt(dr1(0))
                         End If
                         If dr1(1) = "PriceUnit" Then
-                            LastPriceUnitVal.SelectedValue = dr1(0)
+                            LastPriceUnitVal.SelectedValue = CInt(dr1(0))
                         End If
                         If dr1(1) = "SelectedLanguage" Then
-                            LastSelectedLanguageComboBox.SelectedValue = dr1(0)
+                            LastSelectedLanguageComboBox.SelectedValue = CInt(dr1(0))
                         End If
 
                         If dr1(1) = "ImageNecessary" Then
                             LastImageNecessaryVal.Checked = dr1(0)
                         End If
                         If dr1(1) = "PrintType" Then
-                            LastPrintTypeVal.SelectedValue = dr1(0)
+                            LastPrintTypeVal.SelectedValue = CInt(dr1(0))
                         End If
                         If dr1(1) = "Phone" Then
                             LastPhoneVal.Checked = dr1(0)

@@ -13,6 +13,10 @@ webpid=$!
 trap 'kill $sqlpid $webpid 2>/dev/null' EXIT
 sleep 2
 runner=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472" -name xunit.console.exe | head -1)
+# Under xunit, Application.StartupPath is the runner's folder, and the admin form's Execute reads
+# Query\*.sql from there: run the runner from a copy with the program's Query folder beside it.
+cp -r "$(dirname "$runner")" "$data/runner" && cp -r 002_ChangeAppset/src/bin/Debug/net48/Query "$data/runner/" || exit 1
+runner="$data/runner/xunit.console.exe"
 tests=$(ls tests/*/bin/Debug/net48/*Tests.dll)
 xvfb-run -a mono "$runner" $tests -parallel none 2>&1 | tee /tmp/xunit.out
 passed=0; failed=0

@@ -272,8 +272,10 @@ Partial Public Class ChangeAppset1
                             cn.Close()
                         Catch ex As Exception
                             ' Any failure leaves dt4ping empty. The loop below then changes no
-                            ' checkbox, and each keeps its previous state.
-                            If ex.Message.Contains("SQL") Then
+                            ' checkbox, and each keeps its previous state. Mono's SqlClient reports a
+                            ' server it cannot reach as "Snix_Connect (provider: SNI_PN7, error: 25 -
+                            ' SNI_ERROR_25)", without the "SQL" of .NET's network error text.
+                            If ex.Message.Contains("SQL") OrElse ex.Message.Contains("SNI_") Then
                                 MsgBox("به سرور متصل نمی باشد!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                             Else
                                 MsgBox(ex.Message)

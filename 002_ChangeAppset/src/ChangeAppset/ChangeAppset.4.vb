@@ -343,32 +343,7 @@ Partial Public Class ChangeAppset
     ''' Writes the application mode of the older layout, 'Application Mode'; only that layout shows the Mode row.
     ''' </summary>
     Private Sub SaveModeClick(sender As System.Object, e As System.EventArgs) Handles Mode.Click
-        Try
-            ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-            Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
-            Using OleconAge As New OleDbConnection(ConStr)
-                Dim OleCmAge As New OleDbCommand()
-                OleCmAge.Connection = OleconAge
-                OleCmAge.CommandType = CommandType.Text
-                Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
-                Try
-                    OleconAge.Open()
-                Catch ex As Exception
-                    MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    Exit Sub
-                End Try
-                OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='Application Mode'"
-                OleCmAge.Parameters.AddWithValue("@SettingValue", Me.ModeText.Text)
-                OleCmAge.ExecuteNonQuery()
-                OleconAge.Close()
-            End Using
-            DeleteOriginalFile(_settingsFilePath)
-            BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-            DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-            MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
-        Catch ex As Exception
-            MsgBox(ex.ToString)
-        End Try
+        SaveRowSetting(True, "Application Mode", Me.ModeText.Text)
     End Sub
 
     ''' <summary>
@@ -376,114 +351,18 @@ Partial Public Class ChangeAppset
     ''' 'AutoDetection' as a number in the newer one.
     ''' </summary>
     Private Sub SaveAutoDetectionClick(sender As System.Object, e As System.EventArgs) Handles AutoDetection.Click
-        Try
-            If ApplicationSettingsRadio.Checked = True Then
-                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
-                    Try
-                        OleconAge.Open()
-                    Catch ex As Exception
-                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                        Exit Sub
-                    End Try
-                    OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='Fingerprint Verification Module Enabled'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", If(ModeNumeric.Value = 0, "False", "True"))
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
-                End Using
-                DeleteOriginalFile(_settingsFilePath)
-                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
-            Else
-                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
-                    Try
-                        OleconAge.Open()
-                    Catch ex As Exception
-                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                        Exit Sub
-                    End Try
-                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='AutoDetection'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", CStr(ModeNumeric.Value))
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
-                End Using
-                DeleteOriginalFile(_settingsFilePath)
-                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
-            End If
-        Catch ex As Exception
-            MsgBox(ex.ToString)
-        End Try
+        If ApplicationSettingsRadio.Checked = True Then
+            SaveRowSetting(True, "Fingerprint Verification Module Enabled", If(ModeNumeric.Value = 0, "False", "True"))
+        Else
+            SaveRowSetting(False, "AutoDetection", CStr(ModeNumeric.Value))
+        End If
     End Sub
 
     ''' <summary>
     ''' Writes the Pro row: 'Alt F4 Enabled' in the older layout, 'ProfessionalMode' in the newer one.
     ''' </summary>
     Private Sub SaveProClick(sender As System.Object, e As System.EventArgs) Handles Pro.Click
-        Try
-            If ApplicationSettingsRadio.Checked = True Then
-                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
-                    Try
-                        OleconAge.Open()
-                    Catch ex As Exception
-                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                        Exit Sub
-                    End Try
-                    OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='Alt F4 Enabled'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", CStr(ProVal.Value))
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
-                End Using
-                DeleteOriginalFile(_settingsFilePath)
-                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
-            Else
-                ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
-                    Try
-                        OleconAge.Open()
-                    Catch ex As Exception
-                        MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                        Exit Sub
-                    End Try
-                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='ProfessionalMode'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", CStr(ProVal.Value))
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
-                End Using
-                DeleteOriginalFile(_settingsFilePath)
-                BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-                DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-                MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
-            End If
-        Catch ex As Exception
-            MsgBox(ex.ToString)
-        End Try
+        SaveRowSetting(ApplicationSettingsRadio.Checked, If(ApplicationSettingsRadio.Checked, "Alt F4 Enabled", "ProfessionalMode"), CStr(ProVal.Value))
     End Sub
 End Class
 End Namespace

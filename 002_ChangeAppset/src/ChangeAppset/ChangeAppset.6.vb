@@ -276,109 +276,49 @@ Partial Public Class ChangeAppset
 
     End Sub
     ''' <summary>
-    ''' Same steps as SaveGymMode, for the CompanyMode setting.
+    ''' Saves the CompanyMode value in the newer layout, as SaveGymMode does for its row.
     ''' </summary>
     Private Sub SaveCompanyMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Company.Click
-        Try
-            ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-            Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
-            Using cn As New OleDbConnection(strConnection)
-                Dim cmd As New OleDbCommand
-                cmd.Connection = cn
-                cmd.CommandType = Data.CommandType.Text
-                Dim da As New OleDbDataAdapter(cmd)
-                Try
-                    cn.Open()
-                Catch ex As Exception
-                    MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    Exit Sub
-                End Try
-                Dim dt As New DataTable
-                cmd.CommandText = "SELECT * FROM Settings WHERE SettingName='CompanyMode'"
-                da.Fill(dt)
-                If dt.Rows.Count = 0 Then
-                    cmd.CommandText = "INSERT INTO Settings  (SettingValue,SettingName)VALUES(? ,'CompanyMode')"
-                Else
-                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='CompanyMode'"
-                End If
-                cmd.Parameters.AddWithValue("@SettingValue", CStr(CompanyVal.Value))
-                cmd.ExecuteNonQuery()
-                cn.Close()
-            End Using
-            DeleteOriginalFile(_settingsFilePath)
-            BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-            DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-            MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
-        Catch ex As Exception
-            MsgBox(ex.ToString)
-        End Try
+        SaveRowSetting(False, "CompanyMode", CStr(CompanyVal.Value))
     End Sub
     ''' <summary>
-    ''' Same steps as SaveGymMode, for the SMSMode setting.
+    ''' Saves the SMSMode value in the newer layout, as SaveGymMode does for its row.
     ''' </summary>
     Private Sub SaveSmsMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SMS.Click
-        Try
-            ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-            Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
-            Using cn As New OleDbConnection(strConnection)
-                Dim cmd As New OleDbCommand
-                cmd.Connection = cn
-                cmd.CommandType = Data.CommandType.Text
-                Dim da As New OleDbDataAdapter(cmd)
-                Try
-                    cn.Open()
-                Catch ex As Exception
-                    MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    Exit Sub
-                End Try
-                Dim dt As New DataTable
-                cmd.CommandText = "SELECT * FROM Settings WHERE SettingName='SMSMode'"
-                da.Fill(dt)
-                If dt.Rows.Count = 0 Then
-                    cmd.CommandText = "INSERT INTO Settings  (SettingValue,SettingName)VALUES(? ,'SMSMode')"
-                Else
-                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SMSMode'"
-                End If
-                cmd.Parameters.AddWithValue("@SettingValue", CStr(SMSVal.Value))
-                cmd.ExecuteNonQuery()
-                cn.Close()
-            End Using
-            DeleteOriginalFile(_settingsFilePath)
-            BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-            DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-            MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
-        Catch ex As Exception
-            MsgBox(ex.ToString)
-        End Try
+        SaveRowSetting(False, "SMSMode", CStr(SMSVal.Value))
     End Sub
     ''' <summary>
-    ''' Same steps as SaveGymMode, for the MultiUsersMode setting.
+    ''' Saves the MultiUsersMode value in the newer layout, as SaveGymMode does for its row.
     ''' </summary>
     Private Sub SaveMultiUsersMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MultiUsers.Click
+        SaveRowSetting(False, "MultiUsersMode", CStr(MultiUsersVal.Value))
+    End Sub
+    ''' <summary>
+    ''' The steps of the save handlers above, for the six rows that share them: unpacks the protected file,
+    ''' updates the setting in the older [Application Settings] table or the newer Settings table (where a
+    ''' missing row is inserted), then rebuilds the protected file and removes the plain copy.
+    ''' </summary>
+    Private Sub SaveRowSetting(ByVal olderLayout As Boolean, ByVal settingName As String, ByVal settingValue As String)
         Try
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
-            Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
+            Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=" & If(olderLayout, "APPLICATION_SETTINGS_DB_PASSWORD", "SETTINGS_DB_PASSWORD")
             Using cn As New OleDbConnection(strConnection)
                 Dim cmd As New OleDbCommand
                 cmd.Connection = cn
                 cmd.CommandType = Data.CommandType.Text
-                Dim da As New OleDbDataAdapter(cmd)
                 Try
                     cn.Open()
                 Catch ex As Exception
                     MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     Exit Sub
                 End Try
-                Dim dt As New DataTable
-                cmd.CommandText = "SELECT * FROM Settings WHERE SettingName='MultiUsersMode'"
-                da.Fill(dt)
-                If dt.Rows.Count = 0 Then
-                    cmd.CommandText = "INSERT INTO Settings  (SettingValue,SettingName)VALUES(? ,'MultiUsersMode')"
-                Else
-                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='MultiUsersMode'"
+                cmd.CommandText = If(olderLayout, "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]=?", "UPDATE Settings SET SettingValue=? WHERE SettingName=?")
+                cmd.Parameters.AddWithValue("@SettingValue", settingValue)
+                cmd.Parameters.AddWithValue("@SettingName", settingName)
+                If cmd.ExecuteNonQuery() = 0 And Not olderLayout Then
+                    cmd.CommandText = "INSERT INTO Settings (SettingValue,SettingName) VALUES (?,?)"
+                    cmd.ExecuteNonQuery()
                 End If
-                cmd.Parameters.AddWithValue("@SettingValue", CStr(MultiUsersVal.Value))
-                cmd.ExecuteNonQuery()
                 cn.Close()
             End Using
             DeleteOriginalFile(_settingsFilePath)

@@ -22,11 +22,6 @@ Public Class DatabaseTests
                               End Sub)
     End Sub
 
-    ''' <summary>Raises a button's Click, as a user's click does (the hidden ones too).</summary>
-    Private Shared Sub Click(b As Button)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Runs batches on one connection to the stand-in; returns the last one's first value.</summary>
     Private Shared Function Sql(catalog As String, ParamArray batches As String()) As Object
         Using cn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=" & catalog & ";User ID=sa;Password=sa")

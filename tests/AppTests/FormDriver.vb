@@ -78,3 +78,10 @@ Friend Class FormDriver
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 End Class
+
+Friend Module FormActions
+    ' Raises a button's Click as a user's click does, also for the hidden ones.
+    Sub Click(button As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+    End Sub
+End Module

@@ -46,11 +46,6 @@ Public Class SettingsFileTests
         End Try
     End Function
 
-    ' Raises a button's Click as a click does, also for the hidden ones.
-    Private Shared Sub Click(button As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
-    End Sub
-
     Private Shared Function AllControls(parent As Control) As List(Of Control)
         Dim all As New List(Of Control)
         For Each c As Control In parent.Controls

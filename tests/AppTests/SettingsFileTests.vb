@@ -241,7 +241,7 @@ Public Class SettingsFileTests
                     row(f.RFIDIsNew, f.RfidIsNewUpDown, "RFIDIsNew"), row(f.RFIDIP1, f.RfidIp1TextBox, "RFIDIP1"), row(f.RFIDIP2, f.RfidIp2TextBox, "RFIDIP2"),
                     row(f.RFIDIP3, f.RfidIp3TextBox, "RFIDIP3"), row(f.SecurityLevel, f.SecurityLevelInput, "SecurityLevel")}
                 For i = 0 To newer.Length - 1
-                    If TypeOf newer(i).Item2 Is NumericUpDown Then newer(i).Item2.Value = newer(i).Item2.Maximum Else newer(i).Item2.Text = "10.0.0." & i
+                    If TypeOf newer(i).Item2 Is NumericUpDown Then newer(i).Item2.Value = newer(i).Item2.Maximum Else newer(i).Item2.Text = "127.0.0." & i
                     Click(newer(i).Item1)
                     Assert.Equal(newer(i).Item2.Text, Stored(asi, newer(i).Item3))
                 Next
@@ -254,7 +254,7 @@ Public Class SettingsFileTests
                     row(f.AutoDetection, Nothing, "Fingerprint Verification Module Enabled"), row(f.Pro, Nothing, "Alt F4 Enabled"),
                     row(f.FPIsNew, Nothing, "FPIsNew"), row(f.FPIP, Nothing, "FPIP"), row(f.SecurityLevel, Nothing, "SecurityLevel"), row(f.Mode, Nothing, "Application Mode")}
                 older.ToList().ForEach(Sub(o) Click(o.Item1))
-                Assert.Equal({"10.0.0.2", "10.0.0.3", "10.0.0.4", "True", "True", f.ProVal.Text, f.FingerprintIsNewInput.Text, "10.0.0.17", f.SecurityLevelInput.Text, "Net"},
+                Assert.Equal({"127.0.0.2", "127.0.0.3", "127.0.0.4", "True", "True", f.ProVal.Text, f.FingerprintIsNewInput.Text, "127.0.0.17", f.SecurityLevelInput.Text, "Net"},
                              older.Select(Function(o) Stored(asi, o.Item3, True)))
                 d.Stop()
                 Assert.Equal(Enumerable.Repeat(Success, newer.Length + older.Length), d.Messages)

@@ -49,24 +49,9 @@ Public Class DatabaseTests
     Private Shared Function SettingsFile(catalog As String, Optional server As String = "127.0.0.1", Optional user As String = "sa") As String
         Dim folder = IO.Path.Combine(Temp, catalog)
         IO.Directory.CreateDirectory(folder)
-        Dim db = IO.Path.Combine(folder, "AppSett.mdb")
-        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & db)
-            cn.Open()
-            Dim cmd As New Mono.Data.Sqlite.SqliteCommand("CREATE TABLE Settings (SettingName TEXT, SettingValue TEXT)", cn)
-            cmd.ExecuteNonQuery()
-            For Each s In {"SQLServerComputerName=" & server, "SQLServerInstanceName=SQLEXPRESS", "DatabaseName=" & catalog, "SQLServerUsername=" & user, "SQLServerPassword=sa"}
-                cmd.CommandText = "INSERT INTO Settings VALUES ('" & s.Replace("=", "','") & "')"
-                cmd.ExecuteNonQuery()
-            Next
-        End Using
-        Dim asi = IO.Path.Combine(folder, "Appett.ASI")
-        Dim bytes = IO.File.ReadAllBytes(db)
-        Dim file(bytes.Length + 1) As Byte
-        file(0) = AscW("G"c)
-        bytes.CopyTo(file, 1)
-        IO.File.WriteAllBytes(asi, file)
-        IO.File.Delete(db)
-        Return asi
+        Return MakeAsi(folder, "CREATE TABLE Settings (SettingName TEXT, SettingValue TEXT);" & String.Concat(
+            From v In {"SQLServerComputerName=" & server, "SQLServerInstanceName=SQLEXPRESS", "DatabaseName=" & catalog, "SQLServerUsername=" & user, "SQLServerPassword=sa"}
+            Select "INSERT INTO Settings VALUES ('" & v.Replace("=", "','") & "');"))
     End Function
 
     Private Shared Sub Browse(d As FormDriver, f As ChangeAppset1, settings As String)

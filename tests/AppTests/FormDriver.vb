@@ -80,6 +80,21 @@ Friend Class FormDriver
 End Class
 
 Friend Module FormActions
+    ' Makes Appett.ASI in folder: the SQLite database that sql makes, with the byte 'G' before it and
+    ' 0x00 after it, as the program's BuildTelsarexFormatFile writes it.
+    Function MakeAsi(folder As String, sql As String) As String
+        Dim db = IO.Path.Combine(folder, "made.db"), asi = IO.Path.Combine(folder, "Appett.ASI")
+        Using cn As New SqliteConnection("Data Source=" & db)
+            cn.Open()
+            Using cmd As New SqliteCommand(sql, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        IO.File.WriteAllBytes(asi, {CByte(&H47)}.Concat(IO.File.ReadAllBytes(db)).Concat({CByte(0)}).ToArray())
+        IO.File.Delete(db)
+        Return asi
+    End Function
+
     ' Raises a button's Click as a user's click does, also for the hidden ones.
     Sub Click(button As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, {EventArgs.Empty})

@@ -16,16 +16,7 @@ Public Class SettingsFileTests
 
     ' Makes a fresh Appett.ASI in the test's own folder; extraSql runs on the database first.
     Private Function MakeSettingsFile(Optional extraSql As String = "") As String
-        Dim db = Path.Combine(dir, "made.db"), asi = Path.Combine(dir, "Appett.ASI")
-        Using cn As New SqliteConnection("Data Source=" & db)
-            cn.Open()
-            Using cmd As New SqliteCommand(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ExampleSettings.sql")) & ";" & extraSql, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-        File.WriteAllBytes(asi, {CByte(&H47)}.Concat(File.ReadAllBytes(db)).Concat({CByte(0)}).ToArray())
-        File.Delete(db)
-        Return asi
+        Return MakeAsi(dir, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ExampleSettings.sql")) & ";" & extraSql)
     End Function
 
     ' The value the .ASI holds for a setting, in table Settings or (older) [Application Settings].

@@ -135,12 +135,11 @@ Public Module TSql
 
     ''' <summary>
     ''' Turns one T-SQL statement into SQLite text: drops "dbo.", lower-cases @variables (listed
-    ''' in vars), passes CONVERT's type and DATEPART's part as strings, maps LEN/ISNULL/LEFT/RIGHT,
-    ''' (max) sizes, SELECT TOP n, DELETE/INSERT without FROM/INTO, and + next to a string literal.
+    ''' in vars), passes CONVERT's type and DATEPART's part as strings, maps RIGHT,
+    ''' (max) sizes, DELETE/INSERT without FROM/INTO, and + next to a string literal.
     ''' </summary>
     Public Function ToSqlite(s As List(Of Tok), vars As List(Of String)) As String
         Dim o As New List(Of String)
-        Dim limit As String = Nothing
         Dim i = 0, n = s.Count
         While i < n
             Dim tk = s(i), u = tk.U
@@ -162,16 +161,6 @@ Public Module TSql
                 End If
                 If i = 1 AndAlso s(0).U = "DELETE" AndAlso u <> "FROM" Then o.Add("FROM")
                 If i = 1 AndAlso s(0).U = "INSERT" AndAlso u <> "INTO" Then o.Add("INTO")
-                If i = 1 AndAlso s(0).U = "SELECT" AndAlso u = "TOP" Then
-                    If nx = "(" Then
-                        limit = If(i + 2 < n, s(i + 2).Text, "")
-                        i += 4
-                    Else
-                        limit = nx
-                        i += 2
-                    End If
-                    Continue While
-                End If
                 If nx = "(" Then
                     Select Case u
                         Case "CONVERT", "DATEPART"
@@ -187,9 +176,7 @@ Public Module TSql
                             o.Add("'" & arg.ToString().Replace("'", "''") & "'")
                             i = j
                             Continue While
-                        Case "LEN" : o.Add("length") : i += 1 : Continue While
-                        Case "ISNULL" : o.Add("ifnull") : i += 1 : Continue While
-                        Case "LEFT", "RIGHT" : o.Add(u.ToLowerInvariant() & "_") : i += 1 : Continue While
+                        Case "RIGHT" : o.Add("right_") : i += 1 : Continue While
                     End Select
                 End If
                 If u = "MAX" AndAlso i >= 2 AndAlso s(i - 1).Text = "(" AndAlso nx = ")" AndAlso Array.IndexOf({"VARCHAR", "NVARCHAR", "VARBINARY"}, s(i - 2).U) >= 0 Then
@@ -205,7 +192,6 @@ Public Module TSql
             End If
             i += 1
         End While
-        If limit IsNot Nothing Then o.Add("LIMIT " & limit)
         Return String.Join(" ", o)
     End Function
 
@@ -277,7 +263,7 @@ Public Module TSql
     End Function
 
     Public Sub RegisterFunctions()
-        For Each t In {GetType(GetDateFn), GetType(ConvertFn), GetType(DatePartFn), GetType(LeftFn), GetType(RightFn), GetType(PersianDateFn)}
+        For Each t In {GetType(GetDateFn), GetType(ConvertFn), GetType(DatePartFn), GetType(RightFn), GetType(PersianDateFn)}
             SqliteFunction.RegisterFunction(t)
         Next
     End Sub
@@ -348,16 +334,6 @@ Public Module TSql
                 Case "SS", "S", "SECOND" : Return CLng(d.Second)
             End Select
             Throw New ArgumentException("'" & CStr(args(0)) & "' is not a recognized datepart option.")
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="left_", Arguments:=2, FuncType:=FunctionType.Scalar)>
-    Public Class LeftFn
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(args As Object()) As Object
-            If IsNull(args(0)) OrElse IsNull(args(1)) Then Return DBNull.Value
-            Dim s = Text(args(0))
-            Return s.Substring(0, Math.Max(0, Math.Min(s.Length, CInt(args(1)))))
         End Function
     End Class
 

@@ -23,8 +23,6 @@ Partial Public Class MainService
         End Property
     End Class
 
-    Friend Const Caption As String = "خطای سرویس"
-
     Friend IRISQRstr As String = ""
     Friend ErrorMessage As String = ""
     Friend MuseumID As Integer

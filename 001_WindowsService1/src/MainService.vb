@@ -106,8 +106,8 @@ Public Class MainService
         Dim FileCreated As Boolean = LogFileExists()
         CheckFileCreated(My.Application.Info.DirectoryPath + "\ArchiveLogFiles")
         If FileCreated = False Then
-            Dim ErrorMessageResult As MsgBoxResult = MsgBox(ErrorMessage, (MsgBoxStyle.OkOnly Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.Exclamation), Caption)
-            End
+            ' A service has no desktop for a message box: the failed start reports the error.
+            Throw New Exception(ErrorMessage)
         End If
         QRThread = New Thread(AddressOf ProcessQRNewFactures)
         Try
@@ -235,7 +235,7 @@ Public Class MainService
                                                 Factures.MuseumIDs = "Ticket"
                                             ElseIf ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes(ObjectNo).Name = "ID" Then
                                                 If ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes(ObjectNo).InnerText <> 0 Then
-                                                    Factures.Prices = "" + ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes(ObjectNo).InnerText + "}"
+                                                    Factures.Prices = Factures.Prices + "" + ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes(ObjectNo).InnerText + "}"
                                                 End If
                                             ElseIf ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes(ObjectNo).Name = "No" Then
                                                 Factures.Numbers = Factures.Numbers + "" + ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes(ObjectNo).InnerText + "}"
@@ -304,7 +304,8 @@ Public Class MainService
             Using conn As New System.Data.SqlClient.SqlConnection(IRISQRstr)
                 _Mobile = If(_Mobile.Length <= 10, _Mobile, _Mobile.Substring(_Mobile.Length - 10, 10))
                 Try
-                    Throw New Exception(_CountryID.ToString + "," + _ProvinceID.ToString + "," + FactureTypeID.ToString + "," + _NetCode.ToString + "," + PaymentsStr + "," + _Mobile + "," + Price + "," + MuseumID + "," + Number)
+                    ' The card number and the mobile are logged masked, with their last four digits only.
+                    Throw New Exception(_CountryID.ToString + "," + _ProvinceID.ToString + "," + FactureTypeID.ToString + "," + _NetCode.ToString + "," + PaymentsStr.Substring(0, PaymentsStr.LastIndexOf("/") + 1) + Right(_Payments.Pan.ToString, 4).PadLeft(_Payments.Pan.ToString.Length, "*"c) + "," + Right(_Mobile, 4).PadLeft(_Mobile.Length, "*"c) + "," + Price + "," + MuseumID + "," + Number)
                 Catch ex As Exception
                     ErrorFunction(ex)
                 End Try

@@ -26,6 +26,10 @@ Public Class PollTests
             Assert.Equal({5002L, 32024011514051002L, 1002, 3, DBNull.Value, "4}", "Ticket", "9}", "4/120000//0", "", "9351112233"}, rows.Rows(1).ItemArray)
             Threading.Thread.Sleep(13000)
             Assert.Single(LogOf(dir).Split(vbLf).Where(Function(line) line.Contains("32024011514051002")))
+            ' The card number and the mobile reach the log masked.
+            Assert.Contains("3/250000/123456789012/************7890,******4567,", LogOf(dir))
+            Assert.DoesNotContain("6037991234567890", LogOf(dir))
+            Assert.DoesNotContain("9121234567", LogOf(dir))
             Assert.Equal(2, Query("SELECT ID FROM Factures").Rows.Count)
         Finally
             Process.GetProcessById(pid).Kill()

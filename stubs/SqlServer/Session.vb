@@ -251,19 +251,56 @@ Public Class Session
                 Dim name = ObjectName(s, i)
                 If Catalogs.Exists(name) Then Throw New SqlError(1801, "Database '" & name & "' already exists. Choose a different database name.")
                 Catalogs.Create(name)
+                ' ON PRIMARY ( NAME = x, FILENAME = 'p', ... ) LOG ON ( NAME = y, FILENAME = 'q', ... )
+                Dim specs As New List(Of Object()), logical = "", isLog = 0L
+                For j = i To s.Count - 3
+                    If s(j).U = "LOG" Then isLog = 1L
+                    If s(j).U = "NAME" AndAlso s(j + 1).Text = "=" Then logical = Unquote(s(j + 2).Text)
+                    If s(j).U = "FILENAME" AndAlso s(j + 1).Text = "=" Then specs.Add({logical, Unquote(s(j + 2).Text), isLog})
+                Next
+                FilesOf(Catalogs.PathOf(name), name, specs)
             Case k0 = "ALTER" AndAlso k1 = "DATABASE"
                 Dim name = ObjectName(s, i)
                 If Not Catalogs.Exists(name) Then Throw New SqlError(5011, "User does not have permission to alter database '" & name & "', the database does not exist, or the database is not in a state that allows access checks.", 14)
             Case k0 = "BACKUP" OrElse k0 = "RESTORE"
-                Dim name = ObjectName(s, i)
+                Dim name = If(k1 = "FILELISTONLY", "", ObjectName(s, i))
                 Dim fileTok = s.FindIndex(Function(x) x.U = "DISK") + 2
                 If fileTok < 2 OrElse fileTok >= s.Count OrElse s(fileTok).Kind <> "S"c Then Throw New SqlError(102, "Incorrect syntax near '" & s.Last().Text & "'.", 15)
                 Dim device = Unquote(s(fileTok).Text)
                 CloseConn()
                 If k0 = "BACKUP" Then
                     MustExist(name)
+                    FilesOf(Catalogs.PathOf(name), name)
                     CopyFile(Catalogs.PathOf(name), device, device)
+                ElseIf k1 = "FILELISTONLY" Then
+                    If Not IO.File.Exists(device) Then Throw New SqlError(3201, "Cannot open backup device '" & device & "'. Operating system error 2(The system cannot find the file specified.).")
+                    Dim rs As New ResultSet
+                    For Each c In {"LogicalName", "PhysicalName", "Type"}
+                        rs.Columns.Add(New ResultColumn With {.Name = c, .Kind = "s"c, .Size = 8})
+                    Next
+                    For Each f In FilesOf(device, "")
+                        rs.Rows.Add({f(0), f(1), If(CLng(f(2)) = 0, "D", "L")})
+                    Next
+                    out.ResultSet(rs)
+                    out.Done(doneToken, &H11, rs.Rows.Count)
+                    Return
                 Else
+                    ' WITH options, comma-separated: MOVE 'logical' TO 'physical', REPLACE, RECOVERY, NORECOVERY.
+                    Dim moves As New List(Of String())
+                    Dim j = fileTok + 1
+                    If j < s.Count AndAlso s(j).U <> "WITH" Then Throw New SqlError(102, "Incorrect syntax near '" & s(j).Text & "'.", 15)
+                    While j < s.Count
+                        j += 1
+                        If j + 3 < s.Count AndAlso s(j).U = "MOVE" AndAlso s(j + 1).Kind = "S"c AndAlso s(j + 2).U = "TO" AndAlso s(j + 3).Kind = "S"c Then
+                            moves.Add({Unquote(s(j + 1).Text), Unquote(s(j + 3).Text)})
+                            j += 4
+                        ElseIf j < s.Count AndAlso Array.IndexOf({"REPLACE", "RECOVERY", "NORECOVERY"}, s(j).U) >= 0 Then
+                            j += 1
+                        Else
+                            Throw New SqlError(102, "Incorrect syntax near '" & If(j < s.Count, s(j), s.Last()).Text & "'.", 15)
+                        End If
+                        If j < s.Count AndAlso s(j).Text <> "," Then Throw New SqlError(102, "Incorrect syntax near '" & s(j).Text & "'.", 15)
+                    End While
                     If Not Catalogs.IsValidName(name) Then MustExist(name)
                     Dim head(15) As Byte
                     If IO.File.Exists(device) Then
@@ -272,7 +309,15 @@ Public Class Session
                         End Using
                         If Encoding.ASCII.GetString(head) <> "SQLite format 3" & vbNullChar Then Throw New SqlError(3241, "The media family on device '" & device & "' is incorrectly formed. SQL Server cannot process this media family.")
                     End If
+                    If moves.Count > 0 Then
+                        Dim inBackup = FilesOf(device, "").Select(Function(f) CStr(f(0))).ToList()
+                        Dim missing = moves.Find(Function(m) Not inBackup.Contains(m(0), StringComparer.OrdinalIgnoreCase))
+                        If missing IsNot Nothing Then Throw New SqlError(3234, "Logical file '" & missing(0) & "' is not part of database '" & name & "'. Use RESTORE FILELISTONLY to list the logical file names.", 16)
+                    End If
                     CopyFile(device, Catalogs.PathOf(name), device)
+                    For Each m In moves
+                        FilesOf(Catalogs.PathOf(name), name, moved:=m)
+                    Next
                 End If
             Case (k0 = "CREATE" OrElse k0 = "ALTER") AndAlso (k1 = "PROC" OrElse k1 = "PROCEDURE")
                 Dim name = ObjectName(s, i)
@@ -290,11 +335,62 @@ Public Class Session
                 End If
                 SqliteRun("DELETE FROM __procs WHERE name=@n", name)
             Case Else
+                ' sys.database_files: the catalog's files, kept in its __files table.
+                Dim sys = s.FindIndex(Function(x) x.U = "SYS")
+                If sys >= 0 AndAlso sys + 2 < s.Count AndAlso s(sys + 1).Text = "." AndAlso s(sys + 2).U = "DATABASE_FILES" Then
+                    FilesOf(Catalogs.PathOf(db), db)
+                    s.RemoveRange(sys, 3)
+                    s.Insert(sys, New Tok("W"c, "__files"))
+                End If
                 Query(s, params)
                 Return
         End Select
         out.Done(doneToken, 1, 0)
     End Sub
+
+    ''' <summary>
+    ''' The files of a catalog, or of a backup of one, as SQL Server names them: logical name,
+    ''' physical name and type (0 data, 1 log), kept in its __files table. A catalog made without
+    ''' file specs gets name and name_log in the data folder. moved sets one file's physical name.
+    ''' </summary>
+    Private Function FilesOf(sqlitePath As String, name As String, Optional specs As List(Of Object()) = Nothing, Optional moved As String() = Nothing) As List(Of Object())
+        Dim files As New List(Of Object())
+        Try
+            Using cn As New SqliteConnection("Data Source=" & sqlitePath & ";Version=3;Pooling=False")
+                cn.Open()
+                Using cmd As New SqliteCommand("CREATE TABLE IF NOT EXISTS __files(name TEXT, physical_name TEXT, type INTEGER)", cn)
+                    cmd.ExecuteNonQuery()
+                    If moved IsNot Nothing Then
+                        cmd.CommandText = "UPDATE __files SET physical_name=@p WHERE name=@n COLLATE NOCASE"
+                        cmd.Parameters.Add(New SqliteParameter("@n", moved(0)))
+                        cmd.Parameters.Add(New SqliteParameter("@p", moved(1)))
+                        cmd.ExecuteNonQuery()
+                    End If
+                    cmd.CommandText = "SELECT name, physical_name, type FROM __files ORDER BY type"
+                    Using r = cmd.ExecuteReader()
+                        While r.Read()
+                            files.Add({r.GetString(0), r.GetString(1), r.GetInt64(2)})
+                        End While
+                    End Using
+                    If files.Count = 0 AndAlso name <> "" Then
+                        files = If(specs IsNot Nothing AndAlso specs.Count > 0, specs, New List(Of Object()) From {
+                            New Object() {name, Path.Combine(DataDir, name & ".mdf"), 0L}, New Object() {name & "_log", Path.Combine(DataDir, name & "_log.ldf"), 1L}})
+                        cmd.CommandText = "INSERT INTO __files VALUES (@n, @p, @t)"
+                        For Each f In files
+                            cmd.Parameters.Clear()
+                            cmd.Parameters.Add(New SqliteParameter("@n", f(0)))
+                            cmd.Parameters.Add(New SqliteParameter("@p", f(1)))
+                            cmd.Parameters.Add(New SqliteParameter("@t", f(2)))
+                            cmd.ExecuteNonQuery()
+                        Next
+                    End If
+                End Using
+            End Using
+        Catch ex As SqliteException
+            Throw New SqlError(3241, "The media family on device '" & sqlitePath & "' is incorrectly formed. SQL Server cannot process this media family.")
+        End Try
+        Return files
+    End Function
 
     Private Sub MustExist(name As String)
         If Not Catalogs.Exists(name) Then Throw New SqlError(911, "Database '" & name & "' does not exist. Make sure that the name is entered correctly.")

@@ -164,20 +164,41 @@ Public Class DatabaseTests
         Dim script = IO.Path.Combine(Temp, db & ".sql")
         WithAdminForm(Sub(d, f)
                        Browse(d, f, SettingsFile(db))
-                       IO.File.WriteAllText(script, "USE [DBNiku]" & vbLf & "GO" & vbLf & "UPDATE Pages SET Active=1 WHERE PageName='Payroll'" & vbLf & "GO" & vbLf)
+                       ' GO ends a batch only on a line of its own, not inside a word such as CATEGORY.
+                       IO.File.WriteAllText(script, "USE [DBNiku]" & vbLf & "GO" & vbLf & "UPDATE Pages SET Active=1 WHERE PageName='Payroll'" & vbLf & "GO" & vbLf &
+                                            "CREATE TABLE CATEGORY (ID int)" & vbLf & "GO" & vbLf)
                        d.SettingsFile = script
                        Click(f.CreateDBButt)
                        Assert.Empty(d.Messages)
                    End Sub)
         Assert.True(Active(db, "Payroll"))
+        Assert.Equal(0, CInt(Sql(db, "SELECT COUNT(*) FROM CATEGORY")))
+    End Sub
+
+    <Fact>
+    Sub RestoreIntoANewCatalogStopsWhenItCannotBeCreated()
+        Dim db = "T" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        Dim script = IO.Path.Combine(Temp, db & ".sql")
+        WithAdminForm(Sub(d, f)
+                       Browse(d, f, SettingsFile(db))
+                       d.Messages.Clear()
+                       IO.File.WriteAllText(script, "USE [DBNiku]" & vbLf & "GO" & vbLf & "CREATE TABLE Pages (PageName nvarchar(50), Active bit)" & vbLf & "GO" & vbLf)
+                       d.SettingsFile = script
+                       ' The database folder can't be made under a file.
+                       d.Folder = IO.Path.Combine(script, "Data")
+                       Click(f.CreateDBButt)
+                       Assert.Equal("در بازیابی اطلاعات مشکلی وجود دارد!", d.Messages.First())
+                   End Sub)
     End Sub
 
     <Fact>
     Sub RestoreOfABakReplacesTheCatalog()
-        Dim db = NewCatalog(True)
+        ' The backup is another catalog's, with its own logical file names.
+        Dim db = NewCatalog(True), other = NewCatalog(True)
         Dim bak = IO.Path.Combine(Temp, db & ".bak")
         IO.Directory.CreateDirectory(Temp)
-        Sql(db, "BACKUP DATABASE [" & db & "] TO DISK = N'" & bak & "'", "UPDATE Pages SET Active=1")
+        Sql(other, "BACKUP DATABASE [" & other & "] TO DISK = N'" & bak & "'")
+        Sql(db, "UPDATE Pages SET Active=1")
         WithAdminForm(Sub(d, f)
                        Browse(d, f, SettingsFile(db))
                        d.Messages.Clear()
@@ -186,5 +207,8 @@ Public Class DatabaseTests
                        Assert.Equal({"بازیابی اطلاعات با موفقیت انجام شد."}, d.Messages)
                    End Sub)
         Assert.Equal(0, CInt(Sql(db, "SELECT COUNT(*) FROM Pages WHERE Active=1")))
+        ' Its files stay this catalog's own.
+        Assert.Equal({db & ".mdf", db & "_log.ldf"}, {IO.Path.GetFileName(Sql(db, "SELECT physical_name FROM sys.database_files WHERE type=0")),
+                     IO.Path.GetFileName(Sql(db, "SELECT physical_name FROM sys.database_files WHERE type=1"))})
     End Sub
 End Class

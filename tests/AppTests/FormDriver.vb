@@ -7,6 +7,8 @@ Friend Class FormDriver
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Dialogs As New List(Of String)
     Public SettingsFile As String
+    ' The folder picked in a folder dialog; Nothing cancels it.
+    Public Folder As String
     Private ReadOnly _passwords As Queue(Of String)
     Private WithEvents _timer As New System.Windows.Forms.Timer With {.Interval = 50}
     Private _typing As Boolean
@@ -27,6 +29,17 @@ Friend Class FormDriver
             If t.Name = "MessageBoxForm" Then
                 Messages.Add(t.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                 f.Close()
+                Return
+            ElseIf t.Name = "DialogForm" AndAlso TypeOf t.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f) Is FolderBrowserDialog Then
+                If _typing Then Return
+                Dim dialog As FolderBrowserDialog = t.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                Dialogs.Add(f.Text)
+                dialog.SelectedPath = Folder
+                _typing = True
+                f.BeginInvoke(Sub()
+                                  CType(GetType(FolderBrowserDialog).GetField(If(Folder Is Nothing, "cancelButton", "okButton"), BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Button).PerformClick()
+                                  _typing = False
+                              End Sub)
                 Return
             ElseIf t.Name = "DialogForm" AndAlso SettingsFile Is Nothing Then
                 Dialogs.Add(f.Text)

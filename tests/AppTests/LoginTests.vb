@@ -77,6 +77,9 @@ Public Class LoginTests
                            Assert.IsType(Of DataTable)(c.DataSource)
                        Next
                        Assert.Equal("Square", admin.DisplayTypeVal.Text)
+                       ' The Exibition Mode row has a place of its own, under no other control.
+                       Assert.DoesNotContain(admin.ExibitionModeButt.Parent.Controls.Cast(Of Control)(),
+                                             Function(c) c IsNot admin.ExibitionModeButt AndAlso c.Visible AndAlso c.Bounds.IntersectsWith(admin.ExibitionModeButt.Bounds))
                        Assert.Equal(10, admin.PriceUnitVal.Items.Count)
                        admin.Close()
                        main.Close()

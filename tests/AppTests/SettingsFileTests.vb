@@ -174,10 +174,12 @@ Public Class SettingsFileTests
                     End Using
                 End Using
                 Click(f.ChangetoASIButt)
-                d.Stop()
                 Assert.False(File.Exists(mdb))
+                ' With no .mdb beside it, the .ASI is kept as it is.
+                Click(f.ChangetoASIButt)
+                d.Stop()
                 Assert.Equal("edited", Stored(asi, "POSIP"))
-                Assert.Equal({Success, Success}, d.Messages)
+                Assert.Equal({Success, Success, NotValid}, d.Messages)
                 f.Close()
             End Sub)
     End Sub
@@ -208,6 +210,21 @@ Public Class SettingsFileTests
                 Assert.Empty(d.Messages)
                 Assert.Equal(before, File.ReadAllBytes(asi))
                 Assert.False(File.Exists(Path.Combine(Path.GetDirectoryName(asi), "AppSett.mdb")))
+                ' An older-layout file under another name, with no instance name stored, loads too.
+                Dim other = Path.Combine(dir, "Kiosk.ASI")
+                File.Move(MakeSettingsFile("UPDATE [Application Settings] SET [Setting Value]=NULL WHERE [Setting Name]='SQL Server Instance Name'"), other)
+                before = File.ReadAllBytes(other)
+                f.LastDataBaseNameText.Text = ""
+                d = BrowseMain(other, True)
+                Assert.Empty(d.Messages)
+                Assert.Equal({"KioskDB", "SQLEXPRESS"}, {f.LastDataBaseNameText.Text, f.LastSQLServerInstanceNameText.Text})
+                Assert.Equal(before, File.ReadAllBytes(other))
+                ' The saves look for the database by the name Appett.ASI: they refuse and leave the file as it was.
+                Click(f.DataBaseName)
+                d.Stop()
+                Assert.Equal({NotValid}, d.Messages)
+                Assert.Equal(before, File.ReadAllBytes(other))
+                Assert.False(File.Exists(Path.Combine(dir, "AppSett.mdb")))
                 f.Close()
             End Sub)
     End Sub

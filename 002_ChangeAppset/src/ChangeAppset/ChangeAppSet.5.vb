@@ -257,12 +257,12 @@ Partial Public Class ChangeAppset
     End Sub
 
     ''' <summary>
-    ''' Stores FingerprintIpTextBox.Text as FPIP in the table picked by the radio, but only after
-    ''' the dot-count check passes.
+    ''' Stores FingerprintIpTextBox.Text as FPIP in the table picked by the radio, but only when
+    ''' it is an IP address of four numeric parts.
     ''' </summary>
     Private Sub SaveFingerprintIp(sender As Object, e As EventArgs) Handles FPIP.Click
         Try
-            If FingerprintIpTextBox.Text.Split("."c).Length = 4 Then
+            If FingerprintIpTextBox.Text.Split("."c).Length = 4 AndAlso Net.IPAddress.TryParse(FingerprintIpTextBox.Text, Nothing) Then
                 If ApplicationSettingsRadio.Checked = True Then
                     ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                     Dim ConPeltetixString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password={LEGACY_DATABASE_PASSWORD}"

@@ -63,13 +63,12 @@ Partial Public Class ChangeAppset
                     Pro.Text = "AltF4"
                     _settingsFilePath = ImageOpenFileDialog.FileName
                     TextBox1.Text = _settingsFilePath
-                    ' The database path is the picked path with "Appett.ASI" replaced by
-                    ' "AppSett.mdb". The two paths differ only when the picked path contains that
-                    ' exact text.
-                    ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                    ' As in the newer branch, the decoded copy goes into the same folder as
+                    ' AppSett.mdb under any picked name, so it never overwrites the picked file.
+                    ReverseFile(_settingsFilePath, _settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"))
                     ' The Jet 4.0 OLE DB provider is 32-bit only, so this works only when the
                     ' process runs as 32-bit.
-                    Dim connectionstring As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=<LEGACY_DB_PASSWORD>"
+                    Dim connectionstring As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=<LEGACY_DB_PASSWORD>"
                     Dim Access2007Connection As New OleDbConnection(connectionstring)
                     Dim Access2007cmd As OleDbCommand
                     Dim Accessdta As OleDbDataAdapter
@@ -131,7 +130,11 @@ Partial Public Class ChangeAppset
                         dta = New DataTable
                         Accessdta.Fill(dta)
                         For Each row As DataRow In dta.Rows
-                            LastSQLServerInstanceNameText.Text = row(0)
+                            ' A default instance may be stored empty (null); the box then keeps
+                            ' its previous text, as in the newer branch.
+                            If row(0) IsNot System.DBNull.Value Then
+                                LastSQLServerInstanceNameText.Text = row(0)
+                            End If
                             Exit For
                         Next
                         '############
@@ -226,8 +229,8 @@ Partial Public Class ChangeAppset
                     ' same path from the decoded database, then delete the database. If the
                     ' rebuild throws, the original is already gone and only AppSett.mdb remains.
                     DeleteOriginalFile(_settingsFilePath)
-                    BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
-                    DeleteOriginalFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
+                    BuildTelsarexFormatFile(_settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"), _settingsFilePath)
+                    DeleteOriginalFile(_settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"))
 
                 Else
                     ' Cancelling the dialog ends the application only under the same PasswordTextBox

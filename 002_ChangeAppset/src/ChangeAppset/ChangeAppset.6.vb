@@ -111,7 +111,7 @@ Partial Public Class ChangeAppset
     ''' </summary>
     Private Sub SaveRfidIp1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RFIDIP1.Click
         Try
-            If RfidIp1TextBox.Text.Split(".").Length = 4 Then
+            If RfidIp1TextBox.Text.Split(".").Length = 4 AndAlso Net.IPAddress.TryParse(RfidIp1TextBox.Text, Nothing) Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
                 Using cn As New OleDbConnection(strConnection)
@@ -155,7 +155,7 @@ Partial Public Class ChangeAppset
     ''' </summary>
     Private Sub SaveRfidIp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RFIDIP2.Click
         Try
-            If RfidIp2TextBox.Text.Split(".").Length = 4 Then
+            If RfidIp2TextBox.Text.Split(".").Length = 4 AndAlso Net.IPAddress.TryParse(RfidIp2TextBox.Text, Nothing) Then
 
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
@@ -198,7 +198,7 @@ Partial Public Class ChangeAppset
     ''' </summary>
     Private Sub SaveRfidIp3(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RFIDIP3.Click
         Try
-            If RfidIp3TextBox.Text.Split(".").Length = 4 Then
+            If RfidIp3TextBox.Text.Split(".").Length = 4 AndAlso Net.IPAddress.TryParse(RfidIp3TextBox.Text, Nothing) Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"
                 Using cn As New OleDbConnection(strConnection)

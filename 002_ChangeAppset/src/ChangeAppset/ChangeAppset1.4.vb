@@ -80,8 +80,12 @@ Partial Public Class ChangeAppset1
         MsgBox("با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRtlReading, "تبدیل")
     End Sub
     Private Sub ConvertAndDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangetoASIButt.Click
-        ' The .ASI is deleted before the rebuild, and the .mdb only after it. If no .mdb exists,
-        ' the rebuild does nothing and no .ASI remains.
+        ' The .ASI is deleted before the rebuild, and the .mdb only after it, so nothing is touched
+        ' unless a separate .mdb exists to rebuild it from.
+        If SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb") = SettingsFilePath OrElse Not FileIO.FileSystem.FileExists(SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb")) Then
+            MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            Exit Sub
+        End If
         DeleteOriginalFile(SettingsFilePath)
         BuildTelsarexFormatFile(SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), SettingsFilePath)
         DeleteOriginalFile(SettingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
@@ -132,7 +136,9 @@ Partial Public Class ChangeAppset1
             Dim i As Integer
             ' InitialCatalog is not put into this connection string. Statements run in the login's
             ' default database unless the script changes database itself.
-            Sqlcon = New System.Data.SqlClient.SqlConnection("Data Source = " & SQLConnstr.DataSource & ";uid = " & SQLConnstr.UserID & "; password = " & SQLConnstr.Password)
+            Dim serverOnly As New System.Data.SqlClient.SqlConnectionStringBuilder(SQLConnstr.ConnectionString)
+            serverOnly.Remove("Initial Catalog")
+            Sqlcon = New System.Data.SqlClient.SqlConnection(serverOnly.ConnectionString)
             Using Sqlcon
                 Sqlcon.Open()
                 Sqlcommand = New System.Data.SqlClient.SqlCommand()
@@ -146,7 +152,7 @@ Partial Public Class ChangeAppset1
 
                 For i = 0 To stmt.Length - 1
                     Try
-                        Sqlcommand.CommandText = stmt(i).Replace("GO", "")
+                        Sqlcommand.CommandText = stmt(i)
                         Sqlcommand.ExecuteNonQuery()
                     Catch ex As Exception
                         ' Each batch has its own Try, so a failing batch does not stop the rest.
@@ -202,28 +208,38 @@ Partial Public Class ChangeAppset1
         End If
     End Sub
     ''' <summary>
-    ''' Splits str on every occurrence of seperator, with a case-sensitive match, and drops the
-    ''' separators. Empty pieces between adjacent separators are skipped. For example, "A GO B"
-    ''' gives {"A ", " B"}, and "A GO" gives {"A "}. Returns Nothing when str is shorter than
-    ''' seperator.
+    ''' Splits str on every occurrence of seperator that stands alone on its line, with a
+    ''' case-sensitive match, and drops the separators; a word that holds it, such as CATEGORY, is
+    ''' kept whole. Empty pieces between adjacent separators are skipped. For example,
+    ''' "A" + vbLf + "GO" + vbLf + "B" gives {"A" + vbLf, vbLf + "B"}. A str shorter than
+    ''' seperator is returned as its only piece, and an empty one gives no piece.
     ''' </summary>
     Function MySplit(ByVal str As String, ByVal seperator As String) As String()
+        If str.Length < seperator.Length Then Return If(str = "", New String() {}, New String() {str})
         Dim RetStrArray() As String = Nothing
         Dim Pos As Long = 0
+        ' The separator counts only where the rest of its line is blank.
+        Dim IsSeparator = Function(at As Integer) As Boolean
+                              If str.Substring(at, seperator.Length) <> seperator Then Return False
+                              Dim lineStart As Integer = If(at = 0, 0, str.LastIndexOf(CChar(vbLf), at - 1) + 1)
+                              Dim lineEnd As Integer = str.IndexOf(CChar(vbLf), at + seperator.Length)
+                              If lineEnd < 0 Then lineEnd = str.Length
+                              Return str.Substring(lineStart, at - lineStart).Trim() = "" AndAlso str.Substring(at + seperator.Length, lineEnd - at - seperator.Length).Trim() = ""
+                          End Function
         For i As Integer = 0 To str.Length - seperator.Length
             ' The last window decides the final piece. If it is the separator, the text before it
             ' is kept; otherwise everything from Pos to the end is kept.
             If i = str.Length - seperator.Length Then
                 If RetStrArray Is Nothing Then
                     ReDim RetStrArray(0)
-                    If str.Substring(i, seperator.Length) = seperator And Not i - Pos = 0 Then
+                    If IsSeparator(i) And Not i - Pos = 0 Then
                         RetStrArray(0) = str.Substring(Pos, i - Pos)
                     Else
                         RetStrArray(0) = str.Substring(Pos)
                     End If
                 Else
                     ReDim Preserve RetStrArray(RetStrArray.Length)
-                    If str.Substring(i, seperator.Length) = seperator And Not i - Pos = 0 Then
+                    If IsSeparator(i) And Not i - Pos = 0 Then
                         RetStrArray(RetStrArray.Length - 1) = str.Substring(Pos, i - Pos)
                     Else
                         RetStrArray(RetStrArray.Length - 1) = str.Substring(Pos)
@@ -231,7 +247,7 @@ Partial Public Class ChangeAppset1
                 End If
 
             Else
-                If str.Substring(i, seperator.Length) = seperator Then
+                If IsSeparator(i) Then
                     If Not i - Pos = 0 Then
                         If RetStrArray Is Nothing Then
                             ReDim RetStrArray(0)
@@ -263,23 +279,24 @@ Partial Public Class ChangeAppset1
                     strConn.Password = LastSQLServerPasswordText.Text
                     If TestServerConnection(strConn) Then
                         Dim dlg As New FolderBrowserDialog
-                        ' The folder dialog is shown only when the catalog does not exist yet.
-                        ' Otherwise RestoreDatabase gets the SelectedPath of a dialog that was
-                        ' never shown.
+                        ' The folder dialog is shown only when the catalog does not exist yet; its
+                        ' Cancel stops the restore. Otherwise RestoreDatabase gets the SelectedPath
+                        ' of a dialog that was never shown.
                         If Not TestConnectionWithCatalog(strConn) Then
                             dlg.Description = "محل نصب پایگاه اطلاعات داده"
-                            dlg.ShowDialog()
+                            If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                             CreateDatabase(strConn, dlg.SelectedPath)
                         End If
 
 
-                        ' The extension check is case-sensitive. Any other extension, including
-                        ' upper-case ones, does nothing.
-                        If IO.Path.GetExtension(dlgRestoreFile.FileName).TrimStart("."c) = "bak" Then
+                        ' The extension check ignores case, as the dialog's filter does. Any other
+                        ' extension does nothing.
+                        If IO.Path.GetExtension(dlgRestoreFile.FileName).TrimStart("."c).ToLower() = "bak" Then
                             RestoreDatabase(fileName, strConn, dlg.SelectedPath)
-                        ElseIf IO.Path.GetExtension(dlgRestoreFile.FileName).TrimStart("."c) = "sql" Then
+                        ElseIf IO.Path.GetExtension(dlgRestoreFile.FileName).TrimStart("."c).ToLower() = "sql" Then
                             Dim rStrmReader As New IO.StreamReader(fileName)
                             ExecuteBatchScripts(strConn, rStrmReader.ReadToEnd.Replace("DBNiku", LastDataBaseNameText.Text))
+                            rStrmReader.Close()
 
                         End If
                     Else

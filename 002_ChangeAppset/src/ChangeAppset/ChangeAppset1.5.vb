@@ -46,7 +46,9 @@ Partial Public Class ChangeAppset1
             End While
             Dim quotedName As String = dbName.Replace("]", "]]")
             Dim safeLocation As String = backuplocation.Replace("'", "''")
-            Using con As New SqlConnection("Data Source = " + conString.DataSource + ";uid = " + conString.UserID + "; password = " + conString.Password)
+            Dim serverOnly As New SqlConnectionStringBuilder(conString.ConnectionString)
+            serverOnly.Remove("Initial Catalog")
+            Using con As New SqlConnection(serverOnly.ConnectionString)
                 con.Open()
                 Dim cmd As SqlCommand = New SqlCommand()
                 cmd = New SqlCommand()
@@ -61,7 +63,7 @@ Partial Public Class ChangeAppset1
                                       "( NAME = [" + quotedName + "_log], " +
                                       "FILENAME = N'" + safeLocation + "\" + logFileName.Replace("'", "''") + "', " +
                                       "SIZE = 1024KB, MAXSIZE = 2048GB , FILEGROWTH = 10% );"
-                    GrantFolderAccess(backuplocation)
+                    GrantFolderAccess(backuplocation, conString.DataSource)
                     cmd.ExecuteNonQuery()
                 Catch ex As Exception
                     ErrorString = ErrorString + ex.Message + vbLf + vbCr
@@ -70,11 +72,12 @@ Partial Public Class ChangeAppset1
         Catch ex As Exception
             ErrorString = ErrorString + ex.Message + vbLf + vbCr
         End Try
+        If ErrorString <> "" Then Throw New Exception(ErrorString)
     End Sub
 
     Private Sub RestoreDatabase(ByVal source As String, ByVal conString As SqlConnectionStringBuilder, ByVal DBName As String)
         Dim ErrorString As String = ""
-        Using con As New SqlConnection("Data Source = " + conString.DataSource + "; Initial Catalog = " + conString.InitialCatalog + ";uid = " + conString.UserID + "; password = " + conString.Password)
+        Using con As New SqlConnection(conString.ConnectionString)
             Dim quotedCatalog As String = "[" + conString.InitialCatalog.Replace("]", "]]") + "]"
             Dim rcmd As SqlCommand = New SqlCommand()
             Dim da As New SqlDataAdapter(rcmd)
@@ -84,6 +87,9 @@ Partial Public Class ChangeAppset1
             rcmd.Connection = con
             rcmd.CommandType = CommandType.Text
             con.Open()
+            ' The catalog's own data and log files, which the restored files replace.
+            rcmd.CommandText = "SELECT type, physical_name FROM sys.database_files"
+            da.Fill(dt)
             rcmd.CommandText = "USE master; alter database " + quotedCatalog + " set offline with rollback immediate alter database " + quotedCatalog + " set online;"
             rcmd.ExecuteNonQuery()
             Try
@@ -96,8 +102,11 @@ Partial Public Class ChangeAppset1
             Catch ex As Exception
 
             End Try
-            Dim str As String = "USE master; alter database " + quotedCatalog + " set offline with rollback immediate alter database " + quotedCatalog + " set online RESTORE DATABASE " + quotedCatalog + " FROM DISK = N'" + Replace(source, "'", "''") + "' WITH MOVE '" + conString.InitialCatalog.Replace("'", "''") + "' TO 'C:\Program Files\Microsoft SQL Server\MSSQL10_50.SQLEXPRESS\MSSQL\DATA\dbForSocialMigration.mdf', Move 'dbname_log' TO 'C:\Program Files\Microsoft SQL Server\MSSQL10_50.SQLEXPRESS\MSSQL\DATA\dbForSocialMigration_log.mdf'"
-            rcmd.CommandText = str + ", REPLACE;"
+            ' The backup's logical file names, for its data file (D) and its log file (L).
+            rcmd.CommandText = "RESTORE FILELISTONLY FROM DISK = N'" + Replace(source, "'", "''") + "'"
+            da.Fill(cmdresult)
+            Dim str As String = "USE master; alter database " + quotedCatalog + " set offline with rollback immediate alter database " + quotedCatalog + " set online RESTORE DATABASE " + quotedCatalog + " FROM DISK = N'" + Replace(source, "'", "''") + "' WITH MOVE '" + cmdresult.Select("Type='D'")(0)("LogicalName").Replace("'", "''") + "' TO '" + dt.Select("type=0")(0)("physical_name").Replace("'", "''") + "', Move '" + cmdresult.Select("Type='L'")(0)("LogicalName").Replace("'", "''") + "' TO '" + dt.Select("type=1")(0)("physical_name").Replace("'", "''") + "'"
+            rcmd.CommandText = str + ";"
             Try
                 rcmd.ExecuteNonQuery()
             Catch ex As Exception
@@ -113,7 +122,9 @@ Partial Public Class ChangeAppset1
     End Sub
 
     Private Function TestServerConnection(ByVal conString As SqlConnectionStringBuilder) As Boolean
-        Using con As New SqlConnection("Data Source = " + conString.DataSource + ";uid = " + conString.UserID + "; password = " + conString.Password)
+        Dim serverOnly As New SqlConnectionStringBuilder(conString.ConnectionString)
+        serverOnly.Remove("Initial Catalog")
+        Using con As New SqlConnection(serverOnly.ConnectionString)
             Try
                 con.Open()
                 con.Close()
@@ -125,7 +136,7 @@ Partial Public Class ChangeAppset1
     End Function
 
     Private Function TestConnectionWithCatalog(ByVal conString As SqlConnectionStringBuilder) As Boolean
-        Using con As New SqlConnection("Data Source = " + conString.DataSource + "; Initial Catalog = " + conString.InitialCatalog + ";uid = " + conString.UserID + "; password = " + conString.Password)
+        Using con As New SqlConnection(conString.ConnectionString)
             Try
                 con.Open()
                 con.Close()
@@ -136,11 +147,15 @@ Partial Public Class ChangeAppset1
         End Using
     End Function
 
-    Private Sub GrantFolderAccess(ByVal dirPath As String)
+    Private Sub GrantFolderAccess(ByVal dirPath As String, ByVal dataSource As String)
         Dim di As New DirectoryInfo(dirPath)
         Dim sc As New DirectorySecurity
 
-        sc.AddAccessRule(New FileSystemAccessRule("Everyone", FileSystemRights.Modify, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow))
+        ' Only the SQL Server instance's own service account gets rights on the database folder:
+        ' NT SERVICE\MSSQL$<instance>, or NT SERVICE\MSSQLSERVER for the default instance.
+        Dim instance As String = dataSource.Substring(dataSource.IndexOf("\") + 1)
+        Dim serviceAccount As String = If(instance = "" OrElse instance = dataSource, "NT SERVICE\MSSQLSERVER", "NT SERVICE\MSSQL$" + instance)
+        sc.AddAccessRule(New FileSystemAccessRule(serviceAccount, FileSystemRights.Modify, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow))
         di.SetAccessControl(sc)
     End Sub
 

@@ -2,7 +2,8 @@ Namespace ChangeAppset
 Module ChangeUtility
     'Revers File For Handy users
     Public Sub ReverseFile(ByVal convertedFileAddress As String, ByVal originalFileAddress As String)
-        If (FileIO.FileSystem.FileExists(convertedFileAddress)) Then
+        ' A file is never decoded onto itself: opening the target would empty the source.
+        If (FileIO.FileSystem.FileExists(convertedFileAddress)) AndAlso convertedFileAddress <> originalFileAddress Then
             Try
                 Dim fileImage As FileStream = New FileStream(convertedFileAddress, FileMode.Open)
                 Dim originalFile As FileStream = New FileStream(originalFileAddress, FileMode.Create)

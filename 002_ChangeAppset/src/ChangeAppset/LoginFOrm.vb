@@ -15,7 +15,7 @@ Public Class LoginFOrm
         ElseIf PasswordTextBox.Text = "<SEP_PASSWORD>" Then
             SessionState.theLoginRoll = ChangeAppset1.LoginRoll.SEP
             ContinueIsAllowed = True
-            ChangeAppset.AdminMenuItem.Checked = True
+            ChangeAppset.SepMenuItem.Checked = True
             Me.Close()
         ElseIf PasswordTextBox.Text = "<SETTINGS_PASSWORD>" Then
             ChangeAppset.AdminMenuItem.Visible = False

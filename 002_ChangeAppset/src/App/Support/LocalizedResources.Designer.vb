@@ -22,7 +22,7 @@ Namespace App.Support
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("ChangeAppset.Resources", GetType(LocalizedResources).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("App.Support.LocalizedResources", GetType(LocalizedResources).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan

@@ -63,7 +63,7 @@ Friend Class FormDriver
                 Return
             End If
         Next
-        Dim login = open.OfType(Of LoginFOrm).FirstOrDefault(Function(f) f.Visible)
+        Dim login = open.OfType(Of LoginForm).FirstOrDefault(Function(f) f.Visible)
         If login IsNot Nothing AndAlso Not _typing AndAlso _passwords.Count > 0 Then
             _typing = True
             login.PasswordTextBox.Text = _passwords.Dequeue()

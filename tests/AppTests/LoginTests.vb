@@ -88,7 +88,7 @@ Public Class LoginTests
 
     <Fact>
     Sub ClosingTheLoginEndsTheProgram()
-        Dim exe = New Uri(GetType(LoginFOrm).Assembly.CodeBase).LocalPath
+        Dim exe = New Uri(GetType(LoginForm).Assembly.CodeBase).LocalPath
         Using p = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False})
             Try
                 Dim login = IntPtr.Zero

@@ -1,5 +1,5 @@
 Namespace ChangeAppset
-Public Class LoginFOrm
+Public Class LoginForm
     Private ContinueIsAllowed As Boolean = False
     Private Sub ClickMe() Handles LoginButton.Click
         ' Only an empty box or a single space counts as no password; any other blank text gets the
@@ -31,7 +31,7 @@ Public Class LoginFOrm
         End If
     End Sub
 
-    Private Sub LoginFOrm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub LoginForm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing without a valid login ends the whole program, so every success branch sets
         ' ContinueIsAllowed before calling Me.Close().
         If ContinueIsAllowed = False Then
@@ -40,11 +40,11 @@ Public Class LoginFOrm
         End If
     End Sub
 
-    Private Sub LoginFOrm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub LoginForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Enter Then ClickMe()
     End Sub
 
-    Private Sub LoginFOrm_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+    Private Sub LoginForm_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         ' Lets the form see Enter pressed in the password box, treating it as a Login click.
         Me.KeyPreview = True
     End Sub

@@ -55,7 +55,7 @@ Public Class LoginTests
                        Assert.False(main.ToolsMenuItem.Visible)
                        Assert.True(main.SepMenuItem.Checked)
                        Assert.Equal(1, d.Dialogs.Count)
-                       Assert.Equal("Setting Files|*.ASI", main.ImageOpenFileDialog.Filter)
+                       Assert.Equal("Setting Files|*.ASI", main.SettingsFileDialog.Filter)
                        main.Close()
                    End Sub)
     End Sub

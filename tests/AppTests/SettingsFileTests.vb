@@ -242,7 +242,7 @@ Public Class SettingsFileTests
                     row(f.SQLServerComputerName, f.SqlComputerNameBox, "SQLServerComputerName"),
                     row(f.SQLServerInstanceName, f.SqlInstanceNameBox, "SQLServerInstanceName"), row(f.DataBaseName, f.DatabaseNameBox, "DatabaseName"),
                     row(f.WorkBook, f.WorkBookModeUpDown, "WorkBookMode"), row(f.FullScreen, f.FullScreenNumeric, "FullScreen"),
-                    row(f.AutoDetection, f.ModeNumeric, "AutoDetection"), row(f.Pro, f.ProVal, "ProfessionalMode"), row(f.Company, f.CompanyVal, "CompanyMode"),
+                    row(f.AutoDetection, f.AutoDetectionVal, "AutoDetection"), row(f.Pro, f.ProVal, "ProfessionalMode"), row(f.Company, f.CompanyVal, "CompanyMode"),
                     row(f.Gym, f.GymModeUpDown, "GymMode"), row(f.SMS, f.SMSVal, "SMSMode"), row(f.MultiUsers, f.MultiUsersVal, "MultiUsersMode"),
                     row(f.FP, f.FingerprintModeInput, "FPMode"), row(f.RFID, f.RfidModeInput, "RFIDMode"), row(f.LAN, f.LanModeInput, "LANMode"),
                     row(f.FPIsNew, f.FingerprintIsNewInput, "FPIsNew"), row(f.FPIP, f.FingerprintIpTextBox, "FPIP"),

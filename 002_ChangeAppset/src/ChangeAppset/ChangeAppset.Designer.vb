@@ -18,7 +18,7 @@ Partial Public Class ChangeAppset
         Me.SqlComputerNameBox = New System.Windows.Forms.TextBox()
         Me.SqlInstanceNameBox = New System.Windows.Forms.TextBox()
         Me.FullScreenNumeric = New System.Windows.Forms.NumericUpDown()
-        Me.ModeNumeric = New System.Windows.Forms.NumericUpDown()
+        Me.AutoDetectionVal = New System.Windows.Forms.NumericUpDown()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
         Me.LastAutoDetectionVal = New System.Windows.Forms.NumericUpDown()
@@ -90,7 +90,7 @@ Partial Public Class ChangeAppset
         Me.ToolsMenuItem = New System.Windows.Forms.MenuItem()
         Me.SepMenuItem = New System.Windows.Forms.MenuItem()
         CType(Me.FullScreenNumeric, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.ModeNumeric, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.AutoDetectionVal, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.LastAutoDetectionVal, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.LastFullScreenVal, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.LastProVal, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -227,14 +227,14 @@ Partial Public Class ChangeAppset
         Me.FullScreenNumeric.TabIndex = 12
         Me.FullScreenNumeric.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'ModeNumeric
+        'AutoDetectionVal
         '
-        Me.ModeNumeric.Location = New System.Drawing.Point(361, 260)
-        Me.ModeNumeric.Maximum = New Decimal(New Integer() {2, 0, 0, 0})
-        Me.ModeNumeric.Name = "AutoDetectionVal"
-        Me.ModeNumeric.Size = New System.Drawing.Size(43, 20)
-        Me.ModeNumeric.TabIndex = 13
-        Me.ModeNumeric.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.AutoDetectionVal.Location = New System.Drawing.Point(361, 260)
+        Me.AutoDetectionVal.Maximum = New Decimal(New Integer() {2, 0, 0, 0})
+        Me.AutoDetectionVal.Name = "AutoDetectionVal"
+        Me.AutoDetectionVal.Size = New System.Drawing.Size(43, 20)
+        Me.AutoDetectionVal.TabIndex = 13
+        Me.AutoDetectionVal.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'Button1
         '
@@ -941,7 +941,7 @@ Partial Public Class ChangeAppset
         Me.Controls.Add(Me.RadioButton2)
         Me.Controls.Add(Me.LastAutoDetectionVal)
         Me.Controls.Add(Me.LastFullScreenVal)
-        Me.Controls.Add(Me.ModeNumeric)
+        Me.Controls.Add(Me.AutoDetectionVal)
         Me.Controls.Add(Me.FullScreenNumeric)
         Me.Controls.Add(Me.TextBox1)
         Me.Controls.Add(Me.Button7)
@@ -952,7 +952,7 @@ Partial Public Class ChangeAppset
         Me.Name = "ChangeAppset"
         Me.Text = "ChangeAppset"
         CType(Me.FullScreenNumeric, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.ModeNumeric, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.AutoDetectionVal, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.LastAutoDetectionVal, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.LastFullScreenVal, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.LastProVal, System.ComponentModel.ISupportInitialize).EndInit()

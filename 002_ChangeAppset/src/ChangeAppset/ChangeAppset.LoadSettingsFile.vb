@@ -16,7 +16,7 @@ Partial Public Class ChangeAppset
             If ApplicationSettingsRadio.Checked = True Then
                 'Editing Fixed Properties For Telsarex Format
                 Dim dta As New DataTable
-                If ImageOpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                If SettingsFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' Hides the fields that only the newer format fills and shows the Pro and
                     ' Mode rows, so the form shows only what this branch loads.
                     NetDBname.Visible = False
@@ -61,14 +61,14 @@ Partial Public Class ChangeAppset
                     ' Pro holds "AltF4" after an older-format load and "Pro" after a
                     ' newer-format load.
                     Pro.Text = "AltF4"
-                    _settingsFilePath = ImageOpenFileDialog.FileName
+                    _settingsFilePath = SettingsFileDialog.FileName
                     TextBox1.Text = _settingsFilePath
                     ' As in the newer branch, the decoded copy goes into the same folder as
                     ' AppSett.mdb under any picked name, so it never overwrites the picked file.
-                    ReverseFile(_settingsFilePath, _settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"))
+                    ReverseFile(_settingsFilePath, _settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"))
                     ' The Jet 4.0 OLE DB provider is 32-bit only, so this works only when the
                     ' process runs as 32-bit.
-                    Dim connectionstring As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=<LEGACY_DB_PASSWORD>"
+                    Dim connectionstring As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=<LEGACY_DB_PASSWORD>"
                     Dim Access2007Connection As New OleDbConnection(connectionstring)
                     Dim Access2007cmd As OleDbCommand
                     Dim Accessdta As OleDbDataAdapter
@@ -221,7 +221,7 @@ Partial Public Class ChangeAppset
                         ' Disposing here releases the lock on AppSett.mdb. The delete of that file
                         ' below would fail while the connection is still open.
                         If Access2007Connection IsNot Nothing Then
-                            CType(Access2007Connection, IDisposable).Dispose()
+                            Access2007Connection.Dispose()
                         End If
                     End Try
 
@@ -229,8 +229,8 @@ Partial Public Class ChangeAppset
                     ' same path from the decoded database, then delete the database. If the
                     ' rebuild throws, the original is already gone and only AppSett.mdb remains.
                     DeleteOriginalFile(_settingsFilePath)
-                    BuildTelsarexFormatFile(_settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"), _settingsFilePath)
-                    DeleteOriginalFile(_settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"))
+                    BuildTelsarexFormatFile(_settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"), _settingsFilePath)
+                    DeleteOriginalFile(_settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"))
 
                 Else
                     ' Cancelling the dialog ends the application only under the same PasswordTextBox
@@ -246,7 +246,7 @@ Partial Public Class ChangeAppset
                 ' Newer format branch. It uses the Settings table with SettingName and
                 ' SettingValue. It also reads the mode, RFID and workbook values that the older
                 ' branch hides.
-                If ImageOpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                If SettingsFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' Reverses the older branch's visibility: the newer-format fields are shown
                     ' and the Mode row is hidden.
                     NetDBname.Visible = True
@@ -289,13 +289,13 @@ Partial Public Class ChangeAppset
                     ModeText.Visible = False
                     LastModeText.Visible = False
                     Pro.Text = "Pro"
-                    _settingsFilePath = ImageOpenFileDialog.FileName
+                    _settingsFilePath = SettingsFileDialog.FileName
                     TextBox1.Text = _settingsFilePath
                     ' SafeFileName is the bare file name, so the decoded copy goes into the same
                     ' folder under any picked name. For example, C:\cfg\X.ASI gives
                     ' C:\cfg\AppSett.mdb.
-                    ReverseFile(_settingsFilePath, _settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"))
-                    Dim connectionstring As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
+                    ReverseFile(_settingsFilePath, _settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"))
+                    Dim connectionstring As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
                     Dim Access2007Connection As New OleDbConnection(connectionstring)
                     Dim Access2007cmd As OleDbCommand
                     Dim Accessdta As OleDbDataAdapter
@@ -513,15 +513,15 @@ Partial Public Class ChangeAppset
                         ' Same as the older branch: the database file must be released before the
                         ' delete calls that follow.
                         If Access2007Connection IsNot Nothing Then
-                            CType(Access2007Connection, IDisposable).Dispose()
+                            Access2007Connection.Dispose()
                         End If
                     End Try
 
                     ' Same order as the older branch, with the database path derived from
                     ' SafeFileName.
                     DeleteOriginalFile(_settingsFilePath)
-                    BuildTelsarexFormatFile(_settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"), _settingsFilePath)
-                    DeleteOriginalFile(_settingsFilePath.Replace(ImageOpenFileDialog.SafeFileName, "AppSett.mdb"))
+                    BuildTelsarexFormatFile(_settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"), _settingsFilePath)
+                    DeleteOriginalFile(_settingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"))
                 End If
             End If
 

@@ -9,7 +9,6 @@ Partial Public Class ChangeAppset
     Friend WithEvents SqlComputerNameBox As System.Windows.Forms.TextBox
     Friend WithEvents SqlInstanceNameBox As System.Windows.Forms.TextBox
     Friend WithEvents FullScreenNumeric As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ModeNumeric As System.Windows.Forms.NumericUpDown
     Friend WithEvents DatabaseNameBox As System.Windows.Forms.TextBox
 
     ''' <summary>
@@ -211,7 +210,7 @@ Partial Public Class ChangeAppset
     End Sub
 
     ''' <summary>
-    ''' Writes the database name and also changes ModeNumeric's upper limit to match the chosen
+    ''' Writes the database name and also changes AutoDetectionVal's upper limit to match the chosen
     ''' layout.
     ''' </summary>
     Private Sub SaveDatabaseNameClick(sender As System.Object, e As System.EventArgs) Handles DataBaseName.Click
@@ -220,7 +219,7 @@ Partial Public Class ChangeAppset
                 ' This is set before any file work, so the new limit stays even if the save later
                 ' fails. NumericUpDown lowers Value to the new Maximum when it is above it, so a
                 ' Value of 2 becomes 1.
-                ModeNumeric.Maximum = 1
+                AutoDetectionVal.Maximum = 1
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
                 Using OleconAge As New OleDbConnection(ConStr)
@@ -248,7 +247,7 @@ Partial Public Class ChangeAppset
             Else
                 ' The Settings layout allows up to 2, so a Value lowered to 1 earlier is not
                 ' raised back.
-                ModeNumeric.Maximum = 2
+                AutoDetectionVal.Maximum = 2
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
                 Using OleconAge As New OleDbConnection(ConStr)
@@ -352,9 +351,9 @@ Partial Public Class ChangeAppset
     ''' </summary>
     Private Sub SaveAutoDetectionClick(sender As System.Object, e As System.EventArgs) Handles AutoDetection.Click
         If ApplicationSettingsRadio.Checked = True Then
-            SaveRowSetting(True, "Fingerprint Verification Module Enabled", If(ModeNumeric.Value = 0, "False", "True"))
+            SaveRowSetting(True, "Fingerprint Verification Module Enabled", If(AutoDetectionVal.Value = 0, "False", "True"))
         Else
-            SaveRowSetting(False, "AutoDetection", CStr(ModeNumeric.Value))
+            SaveRowSetting(False, "AutoDetection", CStr(AutoDetectionVal.Value))
         End If
     End Sub
 

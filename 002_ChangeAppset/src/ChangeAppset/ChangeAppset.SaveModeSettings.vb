@@ -10,7 +10,6 @@ Partial Public Class ChangeAppset
     Friend WithEvents RfidIp2TextBox As System.Windows.Forms.TextBox
     Friend WithEvents RfidIp1TextBox As System.Windows.Forms.TextBox
     Friend WithEvents WorkBookModeUpDown As System.Windows.Forms.NumericUpDown
-#Region "Piece of Code"
     ''' <summary>
     ''' Saves the GymMode value. It unpacks the protected file into a plain database, inserts or
     ''' updates one row in Settings, then rebuilds the protected file and removes the plain copy.
@@ -332,10 +331,7 @@ Partial Public Class ChangeAppset
     Private Sub EmptyEventHandler(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
-    ''' <summary>
-    ''' Runs on the form's Load event, not on a button click.
-    ''' </summary>
-    Private Sub ForwardMainButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ForwardFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ChangeAppset_Load()
     End Sub
 
@@ -353,6 +349,5 @@ Partial Public Class ChangeAppset
     Private Sub ForwardButton7Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Button7_Click()
     End Sub
-#End Region
 End Class
 End Namespace

@@ -23,11 +23,6 @@ Partial Public Class ChangeAppset
     Friend WithEvents AutoDetection As System.Windows.Forms.Button
     Friend WithEvents Button7 As System.Windows.Forms.Button
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents NetDBNameText As System.Windows.Forms.TextBox
-    Friend WithEvents NetServerNameText As System.Windows.Forms.TextBox
-    Friend WithEvents SQLServerComputerNameText As System.Windows.Forms.TextBox
-    Friend WithEvents SQLServerInstanceNameText As System.Windows.Forms.TextBox
-    Friend WithEvents FullScreenVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents AutoDetectionVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
@@ -43,9 +38,7 @@ Partial Public Class ChangeAppset
     Friend WithEvents LastNetServerNameText As System.Windows.Forms.TextBox
     Friend WithEvents LastNetDBNameText As System.Windows.Forms.TextBox
     Friend WithEvents LastDataBaseNameText As System.Windows.Forms.TextBox
-    Friend WithEvents DataBaseNameText As System.Windows.Forms.TextBox
     Friend WithEvents DataBaseName As System.Windows.Forms.Button
-    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
     Friend WithEvents Mode As System.Windows.Forms.Button
     Friend WithEvents LastModeText As System.Windows.Forms.TextBox
@@ -63,41 +56,29 @@ Partial Public Class ChangeAppset
     Friend WithEvents MultiUsersVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents MultiUsers As System.Windows.Forms.Button
     Friend WithEvents LastFPVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents FPVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents FP As System.Windows.Forms.Button
     Friend WithEvents LastRFIDVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents RFIDVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents RFID As System.Windows.Forms.Button
     Friend WithEvents LastLANVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents LANVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents LAN As System.Windows.Forms.Button
     Friend WithEvents LastFPIsNewVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents FPIsNewVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents FPIsNew As System.Windows.Forms.Button
     Friend WithEvents FPIP As System.Windows.Forms.Button
     Friend WithEvents LastFPIPVal As System.Windows.Forms.TextBox
-    Friend WithEvents FPIPVal As System.Windows.Forms.TextBox
     Friend WithEvents LastSecurityLevelVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents SecurityLevelVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents SecurityLevel As System.Windows.Forms.Button
     Friend WithEvents LastGymVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents GymVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents Gym As System.Windows.Forms.Button
     Friend WithEvents LastRFIDIP3Val As System.Windows.Forms.TextBox
-    Friend WithEvents RFIDIP3Val As System.Windows.Forms.TextBox
     Friend WithEvents RFIDIP3 As System.Windows.Forms.Button
     Friend WithEvents LastRFIDIsNewVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents RFIDIsNewVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents RFIDIsNew As System.Windows.Forms.Button
     Friend WithEvents LastRFIDIP2Val As System.Windows.Forms.TextBox
-    Friend WithEvents RFIDIP2Val As System.Windows.Forms.TextBox
     Friend WithEvents RFIDIP2 As System.Windows.Forms.Button
     Friend WithEvents LastRFIDIP1Val As System.Windows.Forms.TextBox
-    Friend WithEvents RFIDIP1Val As System.Windows.Forms.TextBox
     Friend WithEvents RFIDIP1 As System.Windows.Forms.Button
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents LastWorkBookVal As System.Windows.Forms.NumericUpDown
-    Friend WithEvents WorkBookVal As System.Windows.Forms.NumericUpDown
     Friend WithEvents WorkBook As System.Windows.Forms.Button
     Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
@@ -105,7 +86,7 @@ Partial Public Class ChangeAppset
     Friend WithEvents ToolsMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents SepMenuItem As System.Windows.Forms.MenuItem
 
-    Public ImageOpenFileDialog As New OpenFileDialog
+    Public SettingsFileDialog As New OpenFileDialog
 
     ''' <summary>
     ''' This holds the Program Files folder itself, not a settings file, so a file name has to be

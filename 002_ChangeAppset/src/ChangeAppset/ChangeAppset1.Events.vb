@@ -57,9 +57,9 @@ Partial Public Class ChangeAppset1
         'Visit Login Form For Getting User Name And Password
         LoginForm.Close()
         LoginForm.ShowDialog()
-        OpenFileDialog2disk.Filter = "Setting Files|*.ASI"
-        OpenFileDialog2disk.RestoreDirectory = False
-        TextBox1.Text = OpenFileDialog2disk.DefaultExt
+        SettingsFileDialog.Filter = "Setting Files|*.ASI"
+        SettingsFileDialog.RestoreDirectory = False
+        TextBox1.Text = SettingsFileDialog.DefaultExt
 
         ' Every control moves up 200 pixels and the form shrinks by the same amount, so anything
         ' in the top 200 pixels ends up outside the form. Both numbers must stay equal.
@@ -141,7 +141,6 @@ Partial Public Class ChangeAppset1
             Sqlcon = New System.Data.SqlClient.SqlConnection(serverOnly.ConnectionString)
             Using Sqlcon
                 Sqlcon.Open()
-                Sqlcommand = New System.Data.SqlClient.SqlCommand()
                 Sqlcommand = New System.Data.SqlClient.SqlCommand()
                 Sqlcommand.Connection = Sqlcon
                 Sqlcommand.CommandType = System.Data.CommandType.Text

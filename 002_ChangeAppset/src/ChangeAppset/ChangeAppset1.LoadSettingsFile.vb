@@ -15,7 +15,7 @@ Partial Public Class ChangeAppset1
             ' exception caught at the end leaves it False.
             _formLoaded = False
             Dim dt As New DataTable
-            If OpenFileDialog2disk.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If SettingsFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                 SQLServerUsernameText.Visible = True
                 LastSQLServerUsernameText.Visible = True
@@ -25,15 +25,15 @@ Partial Public Class ChangeAppset1
                 LastPrinterNameVal.Visible = True
                 LastFastPrintVal.Visible = True
 
-                SettingsFilePath = OpenFileDialog2disk.FileName
+                SettingsFilePath = SettingsFileDialog.FileName
                 TextBox1.Text = SettingsFilePath
 
                 ' The database path swaps the file name for AppSett.mdb. For example,
                 ' C:\Kiosk\App.dat becomes C:\Kiosk\AppSett.mdb. The same path is rebuilt below
                 ' for the connection, the re-encode and the delete.
-                ReverseFile(SettingsFilePath, SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"))
+                ReverseFile(SettingsFilePath, SettingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"))
 
-                Dim conStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
+                Dim conStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SettingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb") & ";Persist Security Info=True;Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
                 Using cn As New OleDb.OleDbConnection(conStr)
                     Dim cmd As New OleDb.OleDbCommand
                     cmd.Connection = cn
@@ -232,26 +232,26 @@ Partial Public Class ChangeAppset1
                 ' The encoded file is rebuilt at its original path from the decoded database, and
                 ' then the database is removed.
                 DeleteOriginalFile(SettingsFilePath)
-                BuildTelsarexFormatFile(SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"), SettingsFilePath)
-                DeleteOriginalFile(SettingsFilePath.Replace(OpenFileDialog2disk.SafeFileName, "AppSett.mdb"))
+                BuildTelsarexFormatFile(SettingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"), SettingsFilePath)
+                DeleteOriginalFile(SettingsFilePath.Replace(SettingsFileDialog.SafeFileName, "AppSett.mdb"))
                 SQLServerUsernameText.Focus()
                 ' Only these partner values query the SQL Server: none, DBNull, "Valtetec", "Non"
                 ' or an empty string. Any other partner takes the Else branch.
                 If LastPartnerComVal.SelectedItem Is Nothing OrElse LastPartnerComVal.SelectedItem Is DBNull.Value OrElse (LastPartnerComVal.SelectedItem = "Valtetec" Or LastPartnerComVal.SelectedItem = "Non" Or LastPartnerComVal.SelectedItem = "") Then
-                    Dim smsbuilder As New SqlClient.SqlConnectionStringBuilder
+                    Dim sqlBuilder As New SqlClient.SqlConnectionStringBuilder
                     ' The data source is built as server\instance, with backslashes removed from
                     ' the instance. For example, "POS01" and "\SQLEXPRESS" become
                     ' "POS01\SQLEXPRESS".
-                    smsbuilder.DataSource = LastSQLServerComputerNameText.Text & "\" & LastSQLServerInstanceNameText.Text.Replace("\", "")
-                    smsbuilder.InitialCatalog = LastDataBaseNameText.Text
-                    smsbuilder.UserID = LastSQLServerUsernameText.Text
-                    smsbuilder.Password = LastSQLServerPasswordText.Text
+                    sqlBuilder.DataSource = LastSQLServerComputerNameText.Text & "\" & LastSQLServerInstanceNameText.Text.Replace("\", "")
+                    sqlBuilder.InitialCatalog = LastDataBaseNameText.Text
+                    sqlBuilder.UserID = LastSQLServerUsernameText.Text
+                    sqlBuilder.Password = LastSQLServerPasswordText.Text
                     ' A 5-second connect timeout keeps an unreachable server from holding the form
                     ' for the default 15 seconds.
-                    smsbuilder.ConnectTimeout = 5
-                    _connectionString = smsbuilder.ConnectionString
+                    sqlBuilder.ConnectTimeout = 5
+                    _connectionString = sqlBuilder.ConnectionString
 
-                    Dim dt4ping As New DataTable
+                    Dim pagesTable As New DataTable
                     Using cn As New SqlClient.SqlConnection(_connectionString)
 
 
@@ -268,10 +268,10 @@ Partial Public Class ChangeAppset1
                             ' 1.8 seconds instead of waiting.
                             cmd.CommandText = "SET LOCK_TIMEOUT 1800;  SELECT * FROM Pages"
 
-                            da.Fill(dt4ping)
+                            da.Fill(pagesTable)
                             cn.Close()
                         Catch ex As Exception
-                            ' Any failure leaves dt4ping empty. The loop below then changes no
+                            ' Any failure leaves pagesTable empty. The loop below then changes no
                             ' checkbox, and each keeps its previous state. Mono's SqlClient reports a
                             ' server it cannot reach as "Snix_Connect (provider: SNI_PN7, error: 25 -
                             ' SNI_ERROR_25)", without the "SQL" of .NET's network error text.
@@ -287,7 +287,7 @@ Partial Public Class ChangeAppset1
 
                     ' Pages are matched by exact PageName, and names not listed are ignored. A
                     ' NULL Active value shows as unchecked.
-                    For Each dr3 As DataRow In dt4ping.Rows
+                    For Each dr3 As DataRow In pagesTable.Rows
                         If dr3("PageName") = "FinanceSetting" Then
                             FinanceCheckBox.Checked = If(dr3("Active") Is DBNull.Value, False, dr3("Active"))
                         ElseIf dr3("PageName") = "StoreSetting" Then

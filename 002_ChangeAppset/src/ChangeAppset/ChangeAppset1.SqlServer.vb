@@ -10,7 +10,7 @@ Partial Public Class ChangeAppset1
     Private _connectionString As String
     Private _formLoaded As Boolean
     Private SettingsFilePath As String
-    Private OpenFileDialog2disk As New OpenFileDialog
+    Private SettingsFileDialog As New OpenFileDialog
     Private dlgRestoreFile As New OpenFileDialog
 
     Friend WithEvents StoreCheckBox As CheckBox
@@ -51,15 +51,13 @@ Partial Public Class ChangeAppset1
             Using con As New SqlConnection(serverOnly.ConnectionString)
                 con.Open()
                 Dim cmd As SqlCommand = New SqlCommand()
-                cmd = New SqlCommand()
                 cmd.Connection = con
                 cmd.CommandType = CommandType.Text
                 Try
                     cmd.CommandText = "USE master; CREATE DATABASE [" + quotedName + "] ON PRIMARY " +
                                       "( NAME = [" + quotedName + "], FILENAME = N'" + safeLocation + "\" + dataFileName.Replace("'", "''") + "', " +
                                       "SIZE = 3MB , MAXSIZE = UNLIMITED, FILEGROWTH = 1024KB  )"
-                    Dim tcmd As SqlCommand = cmd
-                    tcmd.CommandText += " LOG ON " +
+                    cmd.CommandText += " LOG ON " +
                                       "( NAME = [" + quotedName + "_log], " +
                                       "FILENAME = N'" + safeLocation + "\" + logFileName.Replace("'", "''") + "', " +
                                       "SIZE = 1024KB, MAXSIZE = 2048GB , FILEGROWTH = 10% );"

@@ -1,7 +1,7 @@
 Namespace ChangeAppset
 Public Class LoginForm
     Private ContinueIsAllowed As Boolean = False
-    Private Sub ClickMe() Handles LoginButton.Click
+    Private Sub TryLogin() Handles LoginButton.Click
         ' Only an empty box or a single space counts as no password; any other blank text gets the
         ' incorrect-password message.
         If PasswordTextBox.Text = "" Or PasswordTextBox.Text = " " Then
@@ -21,7 +21,7 @@ Public Class LoginForm
             ChangeAppset.AdminMenuItem.Visible = False
             ChangeAppset.ToolsMenuItem.Visible = False
             ChangeAppset.SepMenuItem.Checked = True
-            ChangeAppset.ImageOpenFileDialog.Filter = "Setting Files|*.ASI"
+            ChangeAppset.SettingsFileDialog.Filter = "Setting Files|*.ASI"
             ChangeAppset.Button7_Click()
             ContinueIsAllowed = True
             Me.Close()
@@ -36,12 +36,11 @@ Public Class LoginForm
         ' ContinueIsAllowed before calling Me.Close().
         If ContinueIsAllowed = False Then
             End
-        Else
         End If
     End Sub
 
     Private Sub LoginForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.Enter Then ClickMe()
+        If e.KeyCode = Keys.Enter Then TryLogin()
     End Sub
 
     Private Sub LoginForm_Load(sender As Object, e As System.EventArgs) Handles Me.Load

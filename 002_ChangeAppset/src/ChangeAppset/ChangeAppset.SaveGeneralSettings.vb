@@ -22,28 +22,27 @@ Partial Public Class ChangeAppset
             ' first.
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-            Using OleconAge As New OleDbConnection(ConStr)
-                Dim OleCmAge As New OleDbCommand()
-                OleCmAge.Connection = OleconAge
-                OleCmAge.CommandType = CommandType.Text
-                Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+            Using con As New OleDbConnection(ConStr)
+                Dim cmd As New OleDbCommand()
+                cmd.Connection = con
+                cmd.CommandType = CommandType.Text
                 Try
                     ' If opening fails, the fixed error message is shown and the handler returns
                     ' from inside Using, which disposes the connection. The delete and rebuild
                     ' steps below are skipped, so the settings file is not rewritten.
-                    OleconAge.Open()
+                    con.Open()
                 Catch ex As Exception
                     MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     Exit Sub
                 End Try
                 ' OleDb binds parameters to ? by position, so the name given to AddWithValue is
                 ' not matched against the SQL.
-                OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='NetDBname'"
-                OleCmAge.Parameters.AddWithValue("@SettingValue", Me.NetDatabaseNameBox.Text)
+                cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='NetDBname'"
+                cmd.Parameters.AddWithValue("@SettingValue", Me.NetDatabaseNameBox.Text)
                 ' An UPDATE that matches no row affects zero rows without raising an error. The
                 ' success message below still appears when the setting name is absent.
-                OleCmAge.ExecuteNonQuery()
-                OleconAge.Close()
+                cmd.ExecuteNonQuery()
+                con.Close()
             End Using
             ' Order matters here. The settings file is removed before the rebuild writes to the
             ' same path, and the .mdb is removed only after it has been passed to the rebuild.
@@ -66,21 +65,20 @@ Partial Public Class ChangeAppset
         Try
             ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
             Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-            Using OleconAge As New OleDbConnection(ConStr)
-                Dim OleCmAge As New OleDbCommand()
-                OleCmAge.Connection = OleconAge
-                OleCmAge.CommandType = CommandType.Text
-                Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+            Using con As New OleDbConnection(ConStr)
+                Dim cmd As New OleDbCommand()
+                cmd.Connection = con
+                cmd.CommandType = CommandType.Text
                 Try
-                    OleconAge.Open()
+                    con.Open()
                 Catch ex As Exception
                     MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     Exit Sub
                 End Try
-                OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='NetServerName'"
-                OleCmAge.Parameters.AddWithValue("@SettingValue", Me.NetServerNameBox.Text)
-                OleCmAge.ExecuteNonQuery()
-                OleconAge.Close()
+                cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='NetServerName'"
+                cmd.Parameters.AddWithValue("@SettingValue", Me.NetServerNameBox.Text)
+                cmd.ExecuteNonQuery()
+                con.Close()
             End Using
             DeleteOriginalFile(_settingsFilePath)
             BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -102,21 +100,20 @@ Partial Public Class ChangeAppset
                 ' The [Application Settings] layout opens with a different database password than
                 ' the Settings layout.
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
-                    OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='SQL Server Computer Name'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", Me.SqlComputerNameBox.Text)
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='SQL Server Computer Name'"
+                    cmd.Parameters.AddWithValue("@SettingValue", Me.SqlComputerNameBox.Text)
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -125,21 +122,20 @@ Partial Public Class ChangeAppset
             Else
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
-                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerComputerName'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", Me.SqlComputerNameBox.Text)
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerComputerName'"
+                    cmd.Parameters.AddWithValue("@SettingValue", Me.SqlComputerNameBox.Text)
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -160,21 +156,20 @@ Partial Public Class ChangeAppset
             If ApplicationSettingsRadio.Checked = True Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
-                    OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='SQL Server Instance Name'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", Me.SqlInstanceNameBox.Text)
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='SQL Server Instance Name'"
+                    cmd.Parameters.AddWithValue("@SettingValue", Me.SqlInstanceNameBox.Text)
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -183,21 +178,20 @@ Partial Public Class ChangeAppset
             Else
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
-                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerInstanceName'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", Me.SqlInstanceNameBox.Text)
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='SQLServerInstanceName'"
+                    cmd.Parameters.AddWithValue("@SettingValue", Me.SqlInstanceNameBox.Text)
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -222,23 +216,22 @@ Partial Public Class ChangeAppset
                 AutoDetectionVal.Maximum = 1
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
                     ' Through the OR, both the 'SIMA EPFS Database Name' row and the 'SQL Database
                     ' Name' row receive the same value, whichever of them exist.
-                    OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='SIMA EPFS Database Name' OR [Setting Name]='SQL Database Name'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", Me.DatabaseNameBox.Text)
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.CommandText = "UPDATE [Application Settings] SET [Setting Value]=? WHERE [Setting Name]='SIMA EPFS Database Name' OR [Setting Name]='SQL Database Name'"
+                    cmd.Parameters.AddWithValue("@SettingValue", Me.DatabaseNameBox.Text)
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -250,21 +243,20 @@ Partial Public Class ChangeAppset
                 AutoDetectionVal.Maximum = 2
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
-                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='DatabaseName'"
-                    OleCmAge.Parameters.AddWithValue("@SettingValue", Me.DatabaseNameBox.Text)
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.CommandText = "UPDATE Settings SET SettingValue=? WHERE SettingName='DatabaseName'"
+                    cmd.Parameters.AddWithValue("@SettingValue", Me.DatabaseNameBox.Text)
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -285,25 +277,24 @@ Partial Public Class ChangeAppset
             If ApplicationSettingsRadio.Checked = True Then
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=APPLICATION_SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
                     ' Only 0 maps to 'False'. Any other value, such as 1 or 2, maps to 'True'.
                     If FullScreenNumeric.Value = 0 Then
-                        OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]='False' WHERE [Setting Name]='Full Screen'"
+                        cmd.CommandText = "UPDATE [Application Settings] SET [Setting Value]='False' WHERE [Setting Name]='Full Screen'"
                     Else
-                        OleCmAge.CommandText = "UPDATE [Application Settings] SET [Setting Value]='True' WHERE [Setting Name]='Full Screen'"
+                        cmd.CommandText = "UPDATE [Application Settings] SET [Setting Value]='True' WHERE [Setting Name]='Full Screen'"
                     End If
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)
@@ -312,22 +303,21 @@ Partial Public Class ChangeAppset
             Else
                 ReverseFile(_settingsFilePath, _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"))
                 Dim ConStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _settingsFilePath.Replace("Appett.ASI", "AppSett.mdb") + ";Persist Security Info=True;Jet OLEDB:Database Password=SETTINGS_DB_PASSWORD"
-                Using OleconAge As New OleDbConnection(ConStr)
-                    Dim OleCmAge As New OleDbCommand()
-                    OleCmAge.Connection = OleconAge
-                    OleCmAge.CommandType = CommandType.Text
-                    Dim OleDaAge As New OleDbDataAdapter(OleCmAge)
+                Using con As New OleDbConnection(ConStr)
+                    Dim cmd As New OleDbCommand()
+                    cmd.Connection = con
+                    cmd.CommandType = CommandType.Text
                     Try
-                        OleconAge.Open()
+                        con.Open()
                     Catch ex As Exception
                         MsgBox("اطلاعات اوليه درست نمي باشد!", MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Exit Sub
                     End Try
                     ' CStr formats the Decimal with the current culture, so a whole value of 1 is
                     ' stored as '1'.
-                    OleCmAge.CommandText = "UPDATE Settings SET SettingValue='" & CStr(FullScreenNumeric.Value) & "' WHERE SettingName='FullScreen'"
-                    OleCmAge.ExecuteNonQuery()
-                    OleconAge.Close()
+                    cmd.CommandText = "UPDATE Settings SET SettingValue='" & CStr(FullScreenNumeric.Value) & "' WHERE SettingName='FullScreen'"
+                    cmd.ExecuteNonQuery()
+                    con.Close()
                 End Using
                 DeleteOriginalFile(_settingsFilePath)
                 BuildTelsarexFormatFile(_settingsFilePath.Replace("Appett.ASI", "AppSett.mdb"), _settingsFilePath)

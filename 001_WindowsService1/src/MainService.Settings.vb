@@ -11,12 +11,12 @@ Partial Public Class MainService
     End Class
 
     Friend Class ErrorMessages
-        Public Shared ReadOnly Property ErrorMessage0 As String
+        Public Shared ReadOnly Property WrongProcedureParameters As String
             Get
                 Return "The stored procedure was called with wrong parameters."
             End Get
         End Property
-        Public Shared ReadOnly Property ErrorMessage1 As String
+        Public Shared ReadOnly Property WebServiceError As String
             Get
                 Return "The museum web service returned an error."
             End Get
@@ -72,7 +72,7 @@ Partial Public Class MainService
         End Try
     End Function
 
-    Friend Sub CheckFileCreated(ByVal dirPath As String)
+    Friend Sub CheckFolderCreated(ByVal dirPath As String)
         Try
             If Not Directory.Exists(dirPath) Then Directory.CreateDirectory(dirPath)
         Catch ex As Exception
@@ -81,8 +81,8 @@ Partial Public Class MainService
 
     Friend Sub CheckAndBackUpLogFiles(ByVal logDir As String, ByVal archiveDir As String)
         Try
-            CheckFileCreated(logDir)
-            CheckFileCreated(archiveDir)
+            CheckFolderCreated(logDir)
+            CheckFolderCreated(archiveDir)
             Dim Stamp As String = DateTime.Now.ToString("yyyyMMdd_HHmmss")
             For Each LogFile As String In Directory.GetFiles(logDir)
                 Try

@@ -104,7 +104,7 @@ Public Class MainService
         CheckAndBackUpLogFiles(My.Application.Info.DirectoryPath + "\LogFiles", My.Application.Info.DirectoryPath + "\ArchiveLogFiles")
         Dim QRThread As System.Threading.Thread
         Dim FileCreated As Boolean = LogFileExists()
-        CheckFileCreated(My.Application.Info.DirectoryPath + "\ArchiveLogFiles")
+        CheckFolderCreated(My.Application.Info.DirectoryPath + "\ArchiveLogFiles")
         If FileCreated = False Then
             ' A service has no desktop for a message box: the failed start reports the error.
             Throw New Exception(ErrorMessage)
@@ -133,11 +133,11 @@ Public Class MainService
             Try
                 Initial()
 
-                Dim FactuesDt As DataTable = SelectSP("SelectFactureAll", True, 30, True, True)
-                If Not FactuesDt Is Nothing Then
-                    FirstFactureIDNumVal = FactuesDt.Rows(0)("Number")
-                    FirstFactureID = FactuesDt.Rows(0)("ID")
-                    LastNetCodeValue = FactuesDt.Rows(0)("NetCode")
+                Dim FacturesDt As DataTable = SelectSP("SelectFactureAll", True, 30, True, True)
+                If Not FacturesDt Is Nothing Then
+                    FirstFactureIDNumVal = FacturesDt.Rows(0)("Number")
+                    FirstFactureID = FacturesDt.Rows(0)("ID")
+                    LastNetCodeValue = FacturesDt.Rows(0)("NetCode")
                 End If
 
                 Dim url As String = "http://museum.example/Console/apps/ludovisi/getTheseExhibits.php?FirstFactureIDNumVal=" + FirstFactureIDNumVal.ToString + "&NetCodeValue=" + LastNetCodeValue.ToString + "&MuseumID=" + MuseumID.ToString
@@ -168,11 +168,7 @@ Public Class MainService
                     ResponseString = JsonConvert.DeserializeObject(responseStatus).ToString
                     ResponseString = ResponseString.Replace("System.Collections.Generic.Dictionary`2", "")
 
-                    Dim xmldocument As New XmlDocument
-
-                    xmldocument = JsonConvert.DeserializeXmlNode("{ ""ROOT"":" & responseStatus & "}", "ROOT")
-
-                    Dim OrderNo As Integer
+                    Dim xmldocument As XmlDocument = JsonConvert.DeserializeXmlNode("{ ""ROOT"":" & responseStatus & "}", "ROOT")
 
                     For ParentsNo As Integer = 0 To xmldocument.ChildNodes(0).ChildNodes.Count - 1
                         Dim Factures As New Facture
@@ -226,8 +222,7 @@ Public Class MainService
                                 Factures.MuseumIDs = ""
                                 Factures.Prices = ""
                                 Factures.Numbers = ""
-                                Dim ExhDocument As New XmlDocument
-                                ExhDocument = JsonConvert.DeserializeXmlNode("{ ""ROOT"":" & xmldocument.ChildNodes(0).ChildNodes(ParentsNo).ChildNodes(FacturesNo).ChildNodes(0).InnerText & "}", "ROOT")
+                                Dim ExhDocument As XmlDocument = JsonConvert.DeserializeXmlNode("{ ""ROOT"":" & xmldocument.ChildNodes(0).ChildNodes(ParentsNo).ChildNodes(FacturesNo).ChildNodes(0).InnerText & "}", "ROOT")
                                 For PresentNo As Integer = 0 To ExhDocument.ChildNodes(0).ChildNodes.Count - 1
                                     For ObjectNo As Integer = 0 To ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes.Count - 1
                                         If ExhDocument.ChildNodes(0).ChildNodes(PresentNo).ChildNodes(0).Name = "Ticket" Then
@@ -269,7 +264,6 @@ Public Class MainService
                                 'Do Nothing
                             End If
                         Next
-                        OrderNo = 0
                         Dim dt As DataTable = SaveFacture(Factures.ID, Factures.Numbers, Factures.MuseumIDs, Factures.Prices, PaymentVar, Factures.Number, Factures.Type, Factures.Foreign, Factures.ProvinceID, Factures.CountryID, Factures.Email, Factures.Mobile, Convert.ToInt64(CInt(Factures.Type).ToString + Factures.Date.ToString + Factures.Time.ToString("0000") + Factures.Number.ToString))
                         If dt Is Nothing Then
                             Throw New Exception(ErrorMessage)
@@ -346,7 +340,7 @@ Public Class MainService
                 cmd.Parameters.Add("@NetCode", SqlDbType.BigInt)
                 cmd.Parameters("@NetCode").Value = _NetCode
                 cmd.CommandText = "SaveFacture"
-                Dim rowCount As Integer = da.Fill(table)
+                da.Fill(table)
                 conn.Close()
             End Using
             Return table
@@ -359,21 +353,19 @@ Public Class MainService
 
     Public Sub ErrorFunction(ByVal ex As Exception)
         If ex.Message.Contains("Procedure or function") Then
-            ErrorMessage = ErrorMessages.ErrorMessage0.ToString
+            ErrorMessage = ErrorMessages.WrongProcedureParameters
         ElseIf (ex.Message.Contains("Func error") Or ex.Message.Contains("WebException: The remote server returned an error")) Then
-            ErrorMessage = ErrorMessages.ErrorMessage1.ToString
+            ErrorMessage = ErrorMessages.WebServiceError
         Else
             ErrorMessage = ex.Message
         End If
         Dim st As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace(ex, True)
-        Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackFrame()
         Dim line As Integer
         Dim StackFrameText As String = ""
         For i As Integer = 0 To st.FrameCount - 1
             line = st.GetFrame(i).GetFileLineNumber()
             StackFrameText = st.GetFrame(i).GetFileName()
             If line > 0 Then
-                sf = st.GetFrame(i)
                 Exit For
             End If
         Next i
